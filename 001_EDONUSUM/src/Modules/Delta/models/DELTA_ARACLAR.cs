@@ -1,0 +1,23 @@
+using System;
+using System.ComponentModel.DataAnnotations;
+
+namespace E_DONUSUM.Modules.Delta.models
+{
+    /// <summary>
+    /// Plate is capped at 13 characters. Both timestamps are nullable and may be absent.
+    /// </summary>
+    public class DELTA_ARACLAR
+    {
+        public long ID { get; set; }
+        [MaxLength(13)]
+        public string Plate { get; set; }
+        [MaxLength(10)]
+        public float Tare { get; set; }
+        [MaxLength(20)]
+        public short FixTare { get; set; }
+        [MaxLength(20)]
+        public short FixTruck { get; set; }
+        public DateTime? TDate { get; set; }
+        public DateTime? TTime { get; set; }
+    }
+}
