@@ -98,7 +98,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
 
             // The grid is cleared first so a failing query does not leave the previous result on
             // screen.
-            gridControl1.DataSource = database.Irsaliye.FindByOptions(options, onlyCreditStatus: true);
+            gridControl1.DataSource = database.Irsaliye.FindByOptions(options, includeCustomers: true);
         }
 
 

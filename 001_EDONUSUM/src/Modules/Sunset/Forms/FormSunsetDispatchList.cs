@@ -84,7 +84,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             // attached.
             gridControl1.DataSource = null;
             var db = new Data.SunsetDatabase();
-            gridControl1.DataSource = db.Irsaliye.FindByOptions(options, findSoforAracBilgisi: true, findTaraflar: false, findUrunTaslak: true);
+            gridControl1.DataSource = db.Irsaliye.FindByOptions(options, includeCustomers: true, includeDetails: false, includeItems: true);
         }
 
         /// <summary>
