@@ -1,0 +1,4 @@
+''' <summary>Güncelleme indirilirken gösterilen ilerleme formu.</summary>
+Friend Class ProgressForm
+
+End Class
