@@ -95,6 +95,22 @@ namespace E_DONUSUM.Forms
         private void MainForm_Shown(object sender, EventArgs e)
         {
             WindowState = FormWindowState.Maximized;
+
+            switch (new SettingsService().VarsayilanModul)
+            {
+                case Modul.FaturaKopyalama when btnModulFaturaKopyala.Visibility == BarItemVisibility.Always:
+                    btnModulFaturaKopyala_ItemClick(sender, null);
+                    break;
+                case Modul.SunsetAktarim when btnModulSunsetAktarim.Visibility == BarItemVisibility.Always:
+                    btnModulSunsetAktarim_ItemClick(sender, null);
+                    break;
+                case Modul.BelrevelAktarim when btnModulBelrevelAktarim.Visibility == BarItemVisibility.Always:
+                    btnModulBelrevelAktarim_ItemClick(sender, null);
+                    break;
+                case Modul.DeltaAktarim when btnModulDeltaAktarim.Visibility == BarItemVisibility.Always:
+                    btnModulDeltaAktarim_ItemClick(sender, null);
+                    break;
+            }
         }
 
         /// <summary>
