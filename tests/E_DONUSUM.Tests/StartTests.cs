@@ -70,6 +70,25 @@ namespace E_DONUSUM.Tests
         }
 
         [Fact]
+        public void Registration_WithAnUnknownProvince_IsRefused()
+        {
+            File.Delete(LisansServisi.LicenseFilePath());
+            string hata = null;
+
+            var seen = Dialogs.Run(() => hata = Program.LisansKontrolEt(), f =>
+            {
+                foreach (var box in new[] { "tbVergiNumarasi", "tbVergiDairesi", "tbFirmaUnvani", "tbAdres", "cbIl" })
+                    Ui.Field<Control>(f, box).Text = "Deneme";
+                Ui.Field<Button>(f, "btnKaydet").PerformClick();
+                f.Close();
+            }, Dialogs.Ok);
+
+            Assert.Equal(2, seen.Count);
+            Assert.Contains("İl bilgisi hatalı", seen[1]);
+            Assert.Equal("Program lisans kaydı yapılmadı.", hata);
+        }
+
+        [Fact]
         public void ModuleButtons_FollowTheLicensedModuleString()
         {
             Assert.Equal("Program lisans kaydı yapılmadı.", ProgramFixture.Trial());
@@ -129,7 +148,8 @@ namespace E_DONUSUM.Tests
             var seen = Dialogs.Run(() => Ui.Handler(form, "btnLisansBilgileri_ItemClick"));
 
             Assert.StartsWith("HakkindaForm|", Assert.Single(seen));
-            Assert.Contains(Program.LisansServisi.SolretorProgramLisans.LisansBitisTarihi, seen[0]);
+            Assert.Contains("15 Gün", seen[0]);
+            Assert.Contains(DateTime.Now.ToString("dd.MM.yyyy"), seen[0]);
         }
 
         [Fact]

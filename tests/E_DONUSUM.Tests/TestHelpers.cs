@@ -114,9 +114,11 @@ namespace E_DONUSUM.Tests
     {
         private const BindingFlags Flags = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
 
+        /// <summary>A field, or a property (Visual Basic WithEvents controls), by name.</summary>
         public static T Field<T>(object owner, string name)
         {
-            return (T)owner.GetType().GetField(name, Flags).GetValue(owner);
+            var field = owner.GetType().GetField(name, Flags);
+            return (T)(field != null ? field.GetValue(owner) : owner.GetType().GetProperty(name, Flags).GetValue(owner));
         }
 
         /// <summary>Calls a handler such as "btnTheme_ItemClick" with null sender and arguments.</summary>

@@ -45,12 +45,12 @@
 
         <table>
           <tr><th>Sevk Adresi</th><td><xsl:apply-templates select="cac:Shipment/cac:Delivery/cac:DeliveryAddress"/></td></tr>
-          <tr><th>Taşıyıcı</th><td><xsl:value-of select="cac:Shipment/cac:Delivery/cac:CarrierParty/cac:PartyName/cbc:Name"/></td></tr>
+          <tr><th>Taşıyıcı</th><td><xsl:value-of select="cac:Shipment/cac:Delivery/cac:CarrierParty/cac:PartyIdentification/cbc:ID"/></td></tr>
           <xsl:for-each select="cac:Shipment/cac:ShipmentStage/cac:DriverPerson">
             <tr><th>Şoför</th><td><xsl:value-of select="cbc:FirstName"/><xsl:text> </xsl:text><xsl:value-of select="cbc:FamilyName"/> (<xsl:value-of select="cbc:NationalityID"/>)</td></tr>
           </xsl:for-each>
-          <xsl:for-each select="cac:Shipment/cac:TransportHandlingUnit/cac:TransportEquipment | cac:Shipment/cac:ShipmentStage/cac:TransportMeans/cac:RoadTransport">
-            <tr><th>Plaka</th><td><xsl:value-of select="cbc:ID | cbc:LicensePlateID"/></td></tr>
+          <xsl:for-each select="cac:Shipment/cac:ShipmentStage/cac:TransportMeans/cac:RoadTransport/cbc:LicensePlateID">
+            <tr><th>Plaka</th><td><xsl:value-of select="."/></td></tr>
           </xsl:for-each>
         </table>
 
@@ -84,9 +84,6 @@
 
   <xsl:template match="cac:Party">
     <b><xsl:value-of select="cac:PartyName/cbc:Name"/></b>
-    <xsl:for-each select="cac:Person">
-      <br/><xsl:value-of select="cbc:FirstName"/><xsl:text> </xsl:text><xsl:value-of select="cbc:FamilyName"/>
-    </xsl:for-each>
     <br/><xsl:apply-templates select="cac:PostalAddress"/>
     <br/>Vergi Dairesi: <xsl:value-of select="cac:PartyTaxScheme/cac:TaxScheme/cbc:Name"/>
     <xsl:for-each select="cac:PartyIdentification/cbc:ID">
@@ -96,7 +93,6 @@
 
   <xsl:template match="cac:PostalAddress | cac:DeliveryAddress">
     <xsl:value-of select="cbc:StreetName"/><xsl:text> </xsl:text>
-    <xsl:value-of select="cbc:BuildingNumber"/><xsl:text> </xsl:text>
     <xsl:value-of select="cbc:CitySubdivisionName"/><xsl:text> / </xsl:text>
     <xsl:value-of select="cbc:CityName"/><xsl:text> </xsl:text>
     <xsl:value-of select="cbc:PostalZone"/><xsl:text> </xsl:text>
