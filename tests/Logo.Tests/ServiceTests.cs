@@ -53,19 +53,18 @@ namespace Logo.Tests
             Assert.Equal(2, copy.STLINES.Count);
             Assert.Equal(1, copy.PAYTRANS.Count);
             Assert.Equal("120.001", copy.CLCARD.CODE);
-            var oldRefs = new[] { copy.LOGICALREF, copy.STFICHE.LOGICALREF, copy.CLFLINE.LOGICALREF, copy.EINVOICEDET.LOGICALREF }.Concat(copy.STLINES.Select(x => x.LOGICALREF)).ToList();
+            var oldRefs = new[] { copy.LOGICALREF, copy.STFICHE.LOGICALREF, copy.CLFLINE.LOGICALREF, copy.EINVOICEDET.LOGICALREF, copy.STLINES[0].LOGICALREF, copy.STLINES[1].LOGICALREF };
             copy.FICHENO = p + "2026000000002";
             copy.STFICHE.FICHENO = p + "T00002";
             copy.EINVOICEDET.ESTATUS = EINVOICESTATUS.WAITING;
             service.Invoice.Ekle(copy, invoiceTemplate.LOGICALREF, dispatchTemplate.LOGICALREF);
 
             var saved = service.Invoice.FaturaBul(copy.LOGICALREF, true, true, true, true, true, true, true);
-            Assert.DoesNotContain(saved.LOGICALREF, oldRefs);
+            Assert.All(new[] { saved.LOGICALREF, saved.STFICHE.LOGICALREF, saved.CLFLINE.LOGICALREF, saved.EINVOICEDET.LOGICALREF, saved.STLINES[0].LOGICALREF, saved.STLINES[1].LOGICALREF }.Zip(oldRefs, (n, o) => n != o), Assert.True);
             Assert.Equal(p + "2026000000002", saved.FICHENO);
             Assert.Equal(1320, saved.NETTOTAL);
             Assert.Equal(new double[] { 1000, 100 }, saved.STLINES.Select(x => x.TOTAL));
-            Assert.Equal(new[] { STLINE_LINETYPE.Malzeme, STLINE_LINETYPE.SERVICE }, saved.STLINES.Select(x => x.LINETYPE));
-            Assert.All(saved.STLINES, x => Assert.DoesNotContain(x.LOGICALREF, oldRefs));
+            Assert.Equal(new[] { STLINE_LINETYPE.Malzeme, STLINE_LINETYPE.SERVICE }, saved.STLINES.Select(x => x.LINETYPE).ToArray());
             Assert.Equal(saved.STFICHE.LOGICALREF, saved.STLINES[0].STFICHEREF);
             Assert.Equal(saved.FICHENO, saved.STFICHE.INVNO);
             Assert.Equal(saved.LOGICALREF, saved.CLFLINE.SOURCEFREF);
