@@ -19,6 +19,9 @@ namespace E_DONUSUM.Tests
     {
         public static readonly string Dir = AppDomain.CurrentDomain.BaseDirectory;
 
+        /// <summary>The SQL Server stand-in's port: SQL_PORT, else 14333.</summary>
+        public static readonly string SqlPort = Environment.GetEnvironmentVariable("SQL_PORT") ?? "14333";
+
         public ProgramFixture()
         {
             WriteSettings();
@@ -32,7 +35,7 @@ namespace E_DONUSUM.Tests
         public static void WriteSettings()
         {
             File.WriteAllText(Path.Combine(Dir, "logo.ini"),
-                "[DB]\nDataSource=127.0.0.1,14333\nUserID=sa\nPassword=sa\nInitialCatalog=LOGO\nFirmNumber=1\nPeriodNumber=1\n");
+                $"[DB]\nDataSource=127.0.0.1,{SqlPort}\nUserID=sa\nPassword=sa\nInitialCatalog=LOGO\nFirmNumber=1\nPeriodNumber=1\n");
             File.WriteAllText(Path.Combine(Dir, "settings.ini"),
                 "[SOLRETOR]\nLisansAdresi=127.0.0.1:18733\nVarsayilanModul=0\n");
         }
