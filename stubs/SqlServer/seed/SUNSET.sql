@@ -1,0 +1,266 @@
+-- Stand-in for Microsoft SQL Server: seed of the SUNSET database (the Sunset plant system's tables,
+-- with the columns its models and queries use). Fixed sample dates in Nov and Dec 2026.
+CREATE TABLE dbo.SUNSET_IRSALIYELER (
+    [ID] int NOT NULL PRIMARY KEY,
+    [IRSALIYE_NO] nvarchar(100) NULL,
+    [TARIH] datetime NULL,
+    [BASLAMA] datetime NULL,
+    [BITIS] datetime NULL,
+    [MIKTAR] decimal(18,3) NULL,
+    [KBI] nvarchar(100) NULL,
+    [KBM] decimal(18,3) NULL,
+    [DBI] nvarchar(100) NULL,
+    [DBM] decimal(18,3) NULL,
+    [ZAYI_MIKTAR] decimal(18,3) NULL,
+    [NET_MIKTAR] decimal(18,3) NULL,
+    [POMPA_PLAKA] nvarchar(100) NULL,
+    [DOKUM] nvarchar(100) NULL,
+    [OPERATOR] nvarchar(100) NULL,
+    [TESLIM_EDEN] nvarchar(100) NULL,
+    [TESLIM_ALAN] nvarchar(100) NULL,
+    [KONTROL] nvarchar(100) NULL,
+    [TESIS_KODU] nvarchar(100) NULL,
+    [DIPNOT_ID] int NULL,
+    [DONUS_ZAMANI] datetime NULL,
+    [YOL] decimal(18,3) NULL,
+    [MUSTERI_CARINO] nvarchar(100) NULL,
+    [BETON_TURU] nvarchar(100) NULL,
+    [BETON_KODU] nvarchar(100) NULL,
+    [BETON_ADI] nvarchar(100) NULL,
+    [BETON_GRUBU] nvarchar(100) NULL,
+    [BETON_AGREGA] nvarchar(100) NULL,
+    [BETON_GRADASYON] nvarchar(100) NULL,
+    [BETON_KIVAMI] nvarchar(100) NULL,
+    [BETON_CEVRE] nvarchar(100) NULL,
+    [BETON_KLORUR] nvarchar(100) NULL,
+    [BETON_OZEL] nvarchar(100) NULL,
+    [BETON_DMAX] nvarchar(100) NULL,
+    [BETON_DMIN] nvarchar(100) NULL,
+    [BETON_SU_CIMENTO_ORANI] nvarchar(100) NULL,
+    [BETON_BIRIM_HACIM] nvarchar(100) NULL,
+    [BETON_ACIKLAMA] nvarchar(100) NULL,
+    [KAMYON_PLAKA] nvarchar(100) NULL,
+    [KAMYON_DOLU] int NULL,
+    [KAMYON_BOS] int NULL,
+    [KAMYON_NET] int NULL,
+    [KAMYON_KANTAR_GIRIS] datetime NULL,
+    [KAMYON_SOFOR] nvarchar(100) NULL,
+    [KAMYON_IADE] int NULL,
+    [KAMYON_IADE_NET] int NULL,
+    [SANTIYE_ID] int NULL,
+    [SIPARIS_ID] int NULL,
+    [RECETE_ID] int NULL,
+    [SOFOR_ID] int NULL,
+    [POMPA_OPERATOR] int NULL,
+    [STATUS] smallint NULL,
+    [LOGICALREF] int NULL,
+    [PROREF] int NULL,
+    [CLIENTREF] int NULL,
+    [SHIPINFOREF] int NULL,
+    [REVREF] int NULL,
+    [ITEMREF] int NULL,
+    [ORFICHEREF] int NULL,
+    [ORFLINEREF] int NULL,
+    [SOURCEINDEX] smallint NULL,
+    [BRANCH] smallint NULL,
+    [FACTORYNR] smallint NULL,
+    [STFICHEREF1] int NULL,
+    [STFICHEREF2] int NULL,
+    [STFICHEREF3] int NULL,
+    [STFICHEREF4] int NULL,
+    [LOCALTIME] datetime NULL,
+    [LOGOTIME] datetime NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_FIRMALAR (
+    [ID] int NOT NULL PRIMARY KEY,
+    [TIPI] nvarchar(100) NULL,
+    [CARINO] nvarchar(100) NULL,
+    [ADI] nvarchar(100) NULL,
+    [ADRES1] nvarchar(100) NULL,
+    [ADRES2] nvarchar(100) NULL,
+    [KENT] nvarchar(100) NULL,
+    [ILCE] nvarchar(100) NULL,
+    [POSTA_KODU] nvarchar(100) NULL,
+    [VERGI_DAIRESI] nvarchar(100) NULL,
+    [VERGI_NO] nvarchar(100) NULL,
+    [TELEFON_1] nvarchar(100) NULL,
+    [TELEFON_2] nvarchar(100) NULL,
+    [TELEFON_3] nvarchar(100) NULL,
+    [FAX] nvarchar(100) NULL,
+    [RISKLI] nvarchar(100) NULL,
+    [ACIKLAMA] nvarchar(100) NULL,
+    [DUZENLEYEN] nvarchar(100) NULL,
+    [DUZENLEME_TARIHI] datetime NULL,
+    [P_KUTU_KOD] nvarchar(100) NULL,
+    [P_KUTUSU] nvarchar(100) NULL,
+    [LOGICALREF] int NULL,
+    [EDINO] nvarchar(100) NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_IRSALIYE_DETAY (
+    [ID] int NOT NULL PRIMARY KEY,
+    [IRSALIYE_ID] int NULL,
+    [PERYOT] smallint NULL,
+    [MALZEME_NO] nvarchar(100) NULL,
+    [MALZEME_ADI] nvarchar(100) NULL,
+    [MALZEME_GRUBU] nvarchar(100) NULL,
+    [SILO_NO] smallint NULL,
+    [RECETE_MIKTARI] decimal(18,3) NULL,
+    [HEDEF] decimal(18,3) NULL,
+    [MIKTAR] decimal(18,3) NULL,
+    [MANUEL] decimal(18,3) NULL,
+    [NEM] decimal(18,3) NULL,
+    [GERIDONUSUM] decimal(18,3) NULL,
+    [GERIDONUSUM_MIKTAR] int NULL,
+    [AGREGA_SUYU] int NULL,
+    [SU_DUZELTME] int NULL,
+    [ZAMAN] datetime NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_MALZEMELER (
+    [ID] int NOT NULL PRIMARY KEY,
+    [MALZEME_NO] nvarchar(100) NULL,
+    [MALZEME_ADI] nvarchar(100) NULL,
+    [GRUBU] nvarchar(100) NULL,
+    [STOK] decimal(18,3) NULL,
+    [ACIKLAMA] nvarchar(100) NULL,
+    [DENSITE] float NULL,
+    [LOGICALREF] int NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_RECETELER (
+    [ID] int NOT NULL PRIMARY KEY,
+    [RECETE_NO] nvarchar(100) NULL,
+    [ADI] nvarchar(100) NULL,
+    [GRUBU] nvarchar(100) NULL,
+    [TURU] nvarchar(100) NULL,
+    [KODU] nvarchar(100) NULL,
+    [AGREGA] nvarchar(100) NULL,
+    [DMAX] nvarchar(100) NULL,
+    [DMIN] nvarchar(100) NULL,
+    [GRADASYON] nvarchar(100) NULL,
+    [KIVAM] nvarchar(100) NULL,
+    [CEVRE] nvarchar(100) NULL,
+    [DOKUM] nvarchar(100) NULL,
+    [KLORUR] nvarchar(100) NULL,
+    [BIRIM_HACIM] nvarchar(100) NULL,
+    [SU_CIMENTO] nvarchar(100) NULL,
+    [OZEL] nvarchar(100) NULL,
+    [ACIKLAMA] nvarchar(100) NULL,
+    [PARAMETRE_1] decimal(18,3) NULL,
+    [PARAMETRE_2] nvarchar(100) NULL,
+    [PARAMETRE_3] nvarchar(100) NULL,
+    [PARAMETRE_4] nvarchar(100) NULL,
+    [PARAMETRE_5] nvarchar(100) NULL,
+    [PARAMETRE_6] nvarchar(100) NULL,
+    [PARAMETRE_7] nvarchar(100) NULL,
+    [PARAMETRE_8] nvarchar(100) NULL,
+    [PARAMETRE_9] nvarchar(100) NULL,
+    [PARAMETRE_10] nvarchar(100) NULL,
+    [PARAMETRE_11] smallint NULL,
+    [PARAMETRE_12] smallint NULL,
+    [PARAMETRE_13] smallint NULL,
+    [TESIS_KODU] nvarchar(100) NULL,
+    [TESIS] nvarchar(100) NULL,
+    [LOGICALREF] int NULL,
+    [ITEMREF] int NULL,
+    [REVREF] int NULL,
+    [REVIZYON] nvarchar(100) NULL,
+    [AKTIF] smallint NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_SOFORLER (
+    [ID] int NOT NULL PRIMARY KEY,
+    [SOFOR] nvarchar(100) NULL,
+    [TELEFON1] nvarchar(100) NULL,
+    [TELEFON2] nvarchar(100) NULL,
+    [TELEFON3] nvarchar(100) NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_SANTIYELER (
+    [ID] int NOT NULL PRIMARY KEY,
+    [MUSTERI_ID] int NULL,
+    [SANTIYE_CARINO] nvarchar(100) NULL,
+    [ADI] nvarchar(100) NULL,
+    [ADRES1] nvarchar(100) NULL,
+    [ADRES2] nvarchar(100) NULL,
+    [KENT] nvarchar(100) NULL,
+    [ILCE] nvarchar(100) NULL,
+    [MESAFE] decimal(18,3) NULL,
+    [TELEFON1] nvarchar(100) NULL,
+    [TELEFON2] nvarchar(100) NULL,
+    [FAX] nvarchar(100) NULL,
+    [DUZENLEYEN] nvarchar(100) NULL,
+    [DUZENLEME_TARIHI] datetime NULL,
+    [LOGICALREF] int NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_DOKUM_SEKILLERI (
+    [DOKUM] nvarchar(100) NOT NULL PRIMARY KEY,
+    [DOKUM_SEKLI] nvarchar(100) NULL,
+    [POMPA] nvarchar(100) NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_ARACLAR (
+    [ID] int NOT NULL PRIMARY KEY,
+    [TASERON_ID] int NULL,
+    [ARAC_NO] int NULL,
+    [PLAKA] nvarchar(100) NULL,
+    [ARAC_TIPI] nvarchar(100) NULL,
+    [MARKA] nvarchar(100) NULL,
+    [MODEL] nvarchar(100) NULL,
+    [KAPASITE] decimal(18,3) NULL,
+    [DARA] int NULL,
+    [KM] int NULL,
+    [MIKTAR] decimal(18,3) NULL,
+    [SOFOR_ID] int NULL,
+    [DUZENLEYEN] nvarchar(100) NULL,
+    [DUZENLEME_TARIHI] datetime NULL,
+    [POMPA_OPERATOR1] int NULL,
+    [POMPA_OPERATOR2] int NULL,
+    [POMPA_OPERATOR3] int NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_URETIM_SIPARISLERI (
+    [ID] int NOT NULL PRIMARY KEY,
+    [MIKTAR] decimal(18,3) NULL
+)
+GO
+
+CREATE TABLE dbo.SUNSET_RECETE_DETAY (
+    [ID] int NOT NULL PRIMARY KEY,
+    [RECETE_ID] int NULL,
+    [MALZEME_ID] int NULL
+)
+GO
+
+INSERT INTO SUNSET_FIRMALAR (ID, TIPI, CARINO, ADI, ADRES1, KENT, ILCE, POSTA_KODU, VERGI_DAIRESI, VERGI_NO, TELEFON_1, DUZENLEYEN, DUZENLEME_TARIHI, LOGICALREF, EDINO) VALUES
+ (1, N'MÜŞTERİ', '120.001', N'ÖRNEK İNŞAAT A.Ş.', N'ÇANKAYA CAD. NO:5', N'ANKARA', N'ÇANKAYA', '06690', N'ÇANKAYA', '3456789012', '03124440001', 'ADMIN', '2026-11-01 09:00:00.000', 1, '1001'),
+ (2, N'MÜŞTERİ', '120.002', N'AHMET YILMAZ', N'GAZİ MAH. NO:7', N'İZMİR', N'BORNOVA', '35040', NULL, '11111111110', '05320000002', 'ADMIN', '2026-11-01 09:00:00.000', 2, '1002');
+INSERT INTO SUNSET_SANTIYELER (ID, MUSTERI_ID, SANTIYE_CARINO, ADI, ADRES1, KENT, ILCE, MESAFE, TELEFON1, FAX, DUZENLEYEN, DUZENLEME_TARIHI) VALUES
+ (17, 1, '120.001', N'ŞANTİYE MERKEZ', N'ETİMESGUT ŞANTİYESİ', N'ANKARA', N'ETİMESGUT', 12.5, '03124440002', '06790', 'ADMIN', '2026-11-01 09:00:00.000'),
+ (18, 2, '120.002', N'BORNOVA KONUT ŞANTİYESİ', N'KAZIMDİRİK MAH.', N'İZMİR', N'BORNOVA', 8, '05320000003', '35040', 'ADMIN', '2026-11-01 09:00:00.000');
+INSERT INTO SUNSET_SOFORLER (ID, SOFOR, TELEFON1, TELEFON2) VALUES (1, N'MEHMET DEMİR', '12345678950', '05321111111'), (2, N'ALİ VELİ KAYA', '23456789012', '05322222222');
+INSERT INTO SUNSET_ARACLAR (ID, ARAC_NO, PLAKA, ARAC_TIPI, MARKA, KAPASITE, DARA, SOFOR_ID) VALUES (1, 1, '06 ABC 123', N'MİKSER', 'MERCEDES', 10, 14000, 1), (2, 2, '35 XYZ 456', N'MİKSER', 'FORD', 9, 13500, 2);
+INSERT INTO SUNSET_DOKUM_SEKILLERI (DOKUM, DOKUM_SEKLI, POMPA) VALUES ('P', N'POMPALI', N'EVET'), ('M', N'MİKSERDEN', N'HAYIR');
+INSERT INTO SUNSET_RECETELER (ID, RECETE_NO, ADI, GRUBU, TURU, KODU, TESIS_KODU, AKTIF) VALUES (1, 'C30', N'C30 BETON', 'BETON', 'C30/37', 'C30', 'T1', 1), (2, 'C25', N'C25 BETON', 'BETON', 'C25/30', 'C25', 'T1', 1);
+INSERT INTO SUNSET_MALZEMELER (ID, MALZEME_NO, MALZEME_ADI, GRUBU, STOK, ACIKLAMA, DENSITE, LOGICALREF) VALUES (1, 'CIM', N'ÇİMENTO CEM I 42.5', 'CIMENTO', 1000, NULL, 3.1, 0), (2, 'KUM', N'KUM 0-4', 'AGREGA', 5000, NULL, 2.65, 0), (3, 'SU', N'SU', 'SU', 0, NULL, 1, 0);
+INSERT INTO SUNSET_RECETE_DETAY (ID, RECETE_ID, MALZEME_ID) VALUES (1, 1, 1), (2, 1, 2), (3, 1, 3), (4, 2, 1), (5, 2, 3);
+INSERT INTO SUNSET_URETIM_SIPARISLERI (ID, MIKTAR) VALUES (1, 60), (2, 24);
+INSERT INTO SUNSET_IRSALIYELER (ID, IRSALIYE_NO, TARIH, BASLAMA, BITIS, MIKTAR, NET_MIKTAR, DOKUM, OPERATOR, TESIS_KODU, MUSTERI_CARINO, BETON_TURU, BETON_KODU, BETON_ADI, BETON_GRUBU, KAMYON_PLAKA, KAMYON_SOFOR, SANTIYE_ID, SIPARIS_ID, RECETE_ID, SOFOR_ID, STATUS, STFICHEREF1, STFICHEREF2) VALUES
+ (1, 'S-000101', '2026-12-01 08:15:00.000', '2026-12-01 08:00:00.000', '2026-12-01 08:15:00.000', 8, 8, 'P', N'OPERATÖR 1', 'T1', '120.001', 'C30/37', 'C30', N'C30 BETON', 'BETON', '06 ABC 123', N'MEHMET DEMİR', 17, 1, 1, 1, 1, NULL, NULL),
+ (2, 'S-000102', '2026-12-02 10:30:00.000', '2026-12-02 10:10:00.000', '2026-12-02 10:30:00.000', 9, 9, 'M', N'OPERATÖR 1', 'T1', '120.001', 'C30/37', 'C30', N'C30 BETON', 'BETON', '06 ABC 123', N'MEHMET DEMİR', 17, 1, 1, 1, 1, 0, 0),
+ (3, 'S-000095', '2026-11-20 14:00:00.000', '2026-11-20 13:45:00.000', '2026-11-20 14:00:00.000', 7.5, 7.5, 'P', N'OPERATÖR 2', 'T1', '120.002', 'C25/30', 'C25', N'C25 BETON', 'BETON', '35 XYZ 456', N'ALİ VELİ KAYA', 18, 2, 2, 2, 1, NULL, NULL);
+INSERT INTO SUNSET_IRSALIYE_DETAY (ID, IRSALIYE_ID, PERYOT, MALZEME_NO, MALZEME_ADI, MALZEME_GRUBU, SILO_NO, RECETE_MIKTARI, HEDEF, MIKTAR, ZAMAN) VALUES
+ (1, 1, 1, 'CIM', N'ÇİMENTO CEM I 42.5', 'CIMENTO', 1, 350, 2800, 2795, '2026-12-01 08:05:00.000'),
+ (2, 1, 1, 'KUM', N'KUM 0-4', 'AGREGA', 2, 900, 7200, 7210, '2026-12-01 08:05:00.000');
