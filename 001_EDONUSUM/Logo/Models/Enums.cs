@@ -41,8 +41,7 @@ namespace Logo.Models
 
     public enum STFICHE_GRPCODE : short
     {
-        Alis = 1,
-        Satis = 2, SalesDespatch = 2, Sales = 2,
+        SalesDespatch = 2, Satis = 2, Sales = 2,
     }
 
     public enum IOCODE : short
@@ -60,8 +59,7 @@ namespace Logo.Models
 
     public enum PERDOC_INFOTYP : short
     {
-        BelgeBilgileri = 5,
-        EDespatchInformation = 6, PerDocDestAdded = 6, eSevkiyatFiisi = 6,
+        PerDocDestAdded = 6, EDespatchInformation = 6, eSevkiyatFiisi = 6,
     }
 
     public enum INVOICE_PROFILEID : short
@@ -89,7 +87,6 @@ namespace Logo.Models
     public enum EARCHIVEDET_INTPAYMENTTYPE : short
     {
         Nakit = 1,
-        KrediKarti = 2,
     }
 
     public enum EARCHIVEDET_SENDMOD : short
