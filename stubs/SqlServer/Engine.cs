@@ -68,6 +68,7 @@ class Catalog
             global::System.IO.File.Delete(tmp);
             using (var s = new Session(this, tmp))
             {
+                s.Run("PRAGMA journal_mode=WAL", null);
                 foreach (var batch in SplitGo(global::System.IO.File.ReadAllText(seed)))
                     foreach (var r in s.Execute(batch, null)) { }
             }
@@ -158,7 +159,7 @@ class Session : IDisposable
         return schema + ".\"" + name.Replace("\"", "\"\"") + "\"";
     }
 
-    void Run(string sql, Dictionary<string, object> p)
+    public void Run(string sql, Dictionary<string, object> p)
     {
         using var c = conn.CreateCommand();
         c.CommandText = sql;
@@ -191,8 +192,7 @@ class Session : IDisposable
         if (f.Is("COMMIT")) { Commit(); return null; }
         if (f.Is("ROLLBACK")) { Rollback(); return null; }
         List<Token> t;
-        try { t = TSql.Rewrite(s, ObjectName); }
-        catch (SqlError) { throw; }
+        t = TSql.Rewrite(s, ObjectName, n => parameters != null && parameters.TryGetValue(n, out var v) && v is string);
         var sql = TSql.Join(t);
         var result = new Result
         {

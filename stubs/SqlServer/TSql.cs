@@ -151,9 +151,10 @@ static class TSql
     };
 
     /// Rewrites one statement's tokens into SQLite. The session resolves database-qualified names.
-    public static List<Token> Rewrite(List<Token> s, Func<string, string, string> objectName)
+    public static List<Token> Rewrite(List<Token> s, Func<string, string, string> objectName, Func<string, bool> textParam)
     {
         var t = new List<Token>(s);
+        bool Text(int k) => k >= 0 && k < t.Count && (t[k].Kind == Tk.Str || t[k].Kind == Tk.Param && textParam(t[k].Text));
         // multi-part names: DB.dbo.T, DB..T, dbo.T, master.sys.databases, sys.tables
         for (int k = 0; k < t.Count; k++)
         {
@@ -177,6 +178,15 @@ static class TSql
         for (int k = 0; k < t.Count; k++)
         {
             var w = t[k];
+            if (w.Kind == Tk.Str && DateLiteral.IsMatch(w.Text))
+                t[k] = new Token(Tk.Str, "'" + DateTime.Parse(w.Text.Trim('\''), System.Globalization.CultureInfo.InvariantCulture).ToString(Functions.DateFormat, System.Globalization.CultureInfo.InvariantCulture) + "'");
+            if (w.Kind == Tk.Op && w.Text == "+" && (Text(k - 1) || Text(k + 1))) t[k] = new Token(Tk.Op, "||");
+            if (s[0].Is("CREATE") && w.Kind == Tk.Word && CharType.IsMatch(w.Text) && k >= 2 && Name(t, k - 1) && (t[k - 2].Text == "(" || t[k - 2].Text == ","))
+            {
+                int e = k + 1 < t.Count && t[k + 1].Text == "(" ? Close(t, k + 1) : k, j = e + 1;
+                while (j < t.Count && t[j].Text != "," && t[j].Text != ")" && !t[j].Is("COLLATE")) j++;
+                if (j >= t.Count || !t[j].Is("COLLATE")) t.InsertRange(e + 1, new[] { new Token(Tk.Word, "COLLATE"), new Token(Tk.Word, "NOCASE") });
+            }
             bool call = k + 1 < t.Count && t[k + 1].Text == "(";
             if (w.Kind == Tk.Word && call && !Dot(t, k - 1) && Renames.TryGetValue(w.Text, out var r)) t[k] = new Token(Tk.Word, r);
             else if (w.Is("@@IDENTITY")) t[k] = new Token(Tk.Word, "last_insert_rowid()");
@@ -246,6 +256,9 @@ static class TSql
         }
         return t;
     }
+
+    static readonly System.Text.RegularExpressions.Regex DateLiteral = new(@"^'\d{4}-\d{2}-\d{2}([ T]\d{2}:\d{2}(:\d{2}(\.\d{1,7})?)?)?'$");
+    static readonly System.Text.RegularExpressions.Regex CharType = new("^(n?(var)?char|n?text|sysname)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
 
     static int TopComma(List<Token> t, int open, int close)
     {

@@ -34,7 +34,7 @@ class TdsConnection
                 if (data == null) break;
                 if ((status & 0x18) != 0 && session != null && loginDb != null)
                 {
-                    session.Rollback();
+                    if ((status & 0x08) != 0) session.Rollback();
                     if (!session.Database.Equals(loginDb, StringComparison.OrdinalIgnoreCase)) session.Use(loginDb);
                 }
                 var w = new TdsWriter();
