@@ -519,7 +519,7 @@ namespace E_DONUSUM.Forms
             this.clmBelgeNo.AppearanceHeader.Options.UseTextOptions = true;
             this.clmBelgeNo.AppearanceHeader.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center;
             resources.ApplyResources(this.clmBelgeNo, "clmBelgeNo");
-            this.clmBelgeNo.FieldName = "DECODE";
+            this.clmBelgeNo.FieldName = "DOCODE";
             this.clmBelgeNo.Name = "clmBelgeNo";
             // 
             // clmCariKod

@@ -43,7 +43,7 @@ namespace E_DONUSUM.Forms.CopyInvoice
         private void Init()
         {
             // Fiş numaralarını otomatik doldur
-            teFaturaNumarasiEFatura.Text = Program.PeriodContext.INVOICE.SonEklenenEArsiviAl()?.FICHENO ?? string.Empty;
+            teFaturaNumarasiEFatura.Text = Program.PeriodContext.INVOICE.SonEklenenEFaturayiAl()?.FICHENO ?? string.Empty;
             teFaturaNumarasiEArsiv.Text = Program.PeriodContext.INVOICE.SonEklenenEArsiviAl()?.FICHENO ?? string.Empty;
             teFaturaNumarasiKagit.Text = string.Empty;
         }
