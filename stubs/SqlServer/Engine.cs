@@ -213,7 +213,7 @@ class Session : IDisposable
             using var rd = c.ExecuteReader();
             if (rd.FieldCount > 0)
             {
-                result.Columns = Columns(rd);
+                result.Columns = Columns(rd, TSql.CastTypes(t));
                 while (rd.Read())
                 {
                     var row = new object[rd.FieldCount];
@@ -245,7 +245,7 @@ class Session : IDisposable
         return new SqlError(50000, msg);
     }
 
-    List<Column> Columns(SqliteDataReader rd)
+    List<Column> Columns(SqliteDataReader rd, string[] casts)
     {
         var cols = new List<Column>();
         var schema = rd.GetSchemaTable();
@@ -257,8 +257,10 @@ class Session : IDisposable
             var column = row["BaseColumnName"] as string;
             var catalogName = row["BaseCatalogName"] as string;
             if (!string.IsNullOrEmpty(table) && !string.IsNullOrEmpty(column)) decl = DeclaredType(catalogName, table, column);
+            if (decl == null && casts != null && casts.Length == rd.FieldCount) decl = casts[i];
             var col = Parse(decl);
             col.Name = rd.GetName(i);
+            if (col.Name.Contains('(')) col.Name = "";
             cols.Add(col);
         }
         return cols;

@@ -215,6 +215,18 @@ static class TSql
                     t[k] = new Token(Tk.Word, "TSQL_CONVERT");
                 }
             }
+            else if (w.Is("CAST") && call)
+            {
+                // CAST(x AS datetime) -> TSQL_CONVERT('datetime', x): SQLite would read the text as a number
+                int e = Close(t, k + 1), a = t.FindLastIndex(e, e - k, x => x.Is("AS"));
+                if (a > k + 2 && t[a + 1].Text.Contains("date", StringComparison.OrdinalIgnoreCase))
+                {
+                    var type = t[a + 1].Text;
+                    t.RemoveRange(a, e - a);
+                    t.InsertRange(k + 2, new[] { new Token(Tk.Str, "'" + type + "'"), new Token(Tk.Op, ",") });
+                    t[k] = new Token(Tk.Word, "TSQL_CONVERT");
+                }
+            }
             else if (w.Is("WITH") && call && k + 2 < t.Count && t[k + 2].Is("NOLOCK"))
             {
                 t.RemoveRange(k, Close(t, k + 1) - k + 1); k--;
@@ -259,6 +271,39 @@ static class TSql
 
     static readonly System.Text.RegularExpressions.Regex DateLiteral = new(@"^'\d{4}-\d{2}-\d{2}([ T]\d{2}:\d{2}(:\d{2}(\.\d{1,7})?)?)?'$");
     static readonly System.Text.RegularExpressions.Regex CharType = new("^(n?(var)?char|n?text|sysname)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+
+    /// The declared type of each top-level select item that is a CAST or CONVERT, null for the others;
+    /// null when the list holds a '*'.
+    public static string[] CastTypes(List<Token> t)
+    {
+        int k = t.FindIndex(x => x.Is("SELECT"));
+        if (k < 0) return null;
+        var items = new List<string>();
+        int d = 0, start = k + 1;
+        for (int j = k + 1; j <= t.Count; j++)
+        {
+            bool end = j == t.Count || d == 0 && (t[j].Is("FROM") || t[j].Is("WHERE") || t[j].Is("ORDER") || t[j].Is("LIMIT") || t[j].Is("UNION"));
+            if (end || d == 0 && t[j].Text == "," && t[j].Kind == Tk.Op)
+            {
+                var item = t.GetRange(start, j - start);
+                if (item.Any(x => x.Text == "*" && x.Kind == Tk.Op) && item.Count <= 3) return null;
+                string type = null;
+                if (item.Count > 3 && item[0].Is("CAST") && item[1].Text == "(")
+                {
+                    int e = Close(item, 1), a = item.FindLastIndex(e, x => x.Is("AS"));
+                    if (a > 1) type = Join(item.GetRange(a + 1, e - a - 1)).Replace(" ", "");
+                }
+                else if (item.Count > 3 && item[0].Is("TSQL_CONVERT")) type = item[2].Text.Trim('\'');
+                items.Add(type);
+                if (end) break;
+                start = j + 1;
+                continue;
+            }
+            if (t[j].Text == "(" && t[j].Kind == Tk.Op) d++;
+            if (t[j].Text == ")" && t[j].Kind == Tk.Op) d--;
+        }
+        return items.ToArray();
+    }
 
     static int TopComma(List<Token> t, int open, int close)
     {
