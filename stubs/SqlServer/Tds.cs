@@ -10,7 +10,7 @@ namespace SqlServerStandIn;
 class TdsConnection
 {
     const int PacketSize = 4096;
-    static readonly byte[] Collation = { 0x09, 0x04, 0xD0, 0x00, 0x34 };
+    static readonly byte[] Collation = { 0x1F, 0x04, 0xD0, 0x00, 0x00 };
     readonly Stream net;
     readonly Catalog cat;
     readonly string user, password;
@@ -149,7 +149,7 @@ class TdsConnection
         var canon = cat.Resolve(db);
         try
         {
-            if (canon == null) throw new SqlError(4060, "");
+            if (canon == null) throw new SqlError(4060, $"unknown database {db}");
             session = new Session(cat, canon);
         }
         catch (Exception e)
@@ -277,6 +277,8 @@ class TdsConnection
 
 class TdsReader
 {
+    // varchar parameters come in the code page of the server's collation (Turkish_CI_AS: 1254)
+    static readonly Encoding Ansi = CodePagesEncodingProvider.Instance.GetEncoding(1254);
     readonly byte[] d;
     int o;
     public TdsReader(byte[] d, int o) { this.d = d; this.o = o; }
@@ -376,7 +378,7 @@ class TdsReader
             else { int len = UShort(); b = len == 0xFFFF ? null : Bytes(len); }
             if (b == null) return null;
             if (!text) return b;
-            return uni ? Encoding.Unicode.GetString(b) : Encoding.Latin1.GetString(b);
+            return uni ? Encoding.Unicode.GetString(b) : Ansi.GetString(b);
         }
         if (t == 0x63 || t == 0x23 || t == 0x22)
         {
@@ -385,7 +387,7 @@ class TdsReader
             int len = Int();
             if (len == -1) return null;
             var b = Bytes(len);
-            return t == 0x63 ? Encoding.Unicode.GetString(b) : t == 0x23 ? Encoding.Latin1.GetString(b) : b;
+            return t == 0x63 ? Encoding.Unicode.GetString(b) : t == 0x23 ? Ansi.GetString(b) : b;
         }
         throw new SqlError(8016, $"The incoming tabular data stream (TDS) remote procedure call (RPC) protocol stream is incorrect. Parameter type 0x{t:X2} is not supported.");
     }
