@@ -17,6 +17,7 @@ static class Program
             return 2;
         }
         var cat = new Catalog(Path.GetFullPath(data), Path.Combine(AppContext.BaseDirectory, "seed"));
+        foreach (var name in cat.Names()) cat.File(name);
         var listener = new TcpListener(IPAddress.Loopback, int.Parse(port));
         listener.Start();
         Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1:{port}, data in {cat.Data}");
