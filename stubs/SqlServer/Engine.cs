@@ -180,7 +180,6 @@ class Session : IDisposable
     Result Statement(List<Token> s, Dictionary<string, object> parameters)
     {
         var f = s[0];
-        var none = new Result { Affected = -1 };
         if (f.Is("GO") || f.Is("PRINT") || f.Is("DECLARE")) return null;
         if (f.Is("SET"))
         {
