@@ -5,10 +5,7 @@ using System.Windows.Forms;
 
 namespace CefSharp
 {
-    public static class Cef
-    {
-        public static bool IsInitialized => true;
-    }
+    public static class Cef { }
 }
 
 namespace CefSharp.WinForms
@@ -19,23 +16,11 @@ namespace CefSharp.WinForms
 
         public ChromiumWebBrowser(string address)
         {
-            Controls.Add(_view);
-            Load(address);
-        }
-
-        public string Address { get; private set; }
-
-        public string Html => _view.Text;
-
-        public void Load(string address)
-        {
             Address = address;
             _view.Text = File.Exists(address) ? File.ReadAllText(address) : "";
+            Controls.Add(_view);
         }
 
-        public void LoadHtml(string html)
-        {
-            _view.Text = html;
-        }
+        public string Address { get; }
     }
 }

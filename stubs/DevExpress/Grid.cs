@@ -121,24 +121,21 @@ namespace DevExpress.XtraGrid.Views.Base
         public abstract void RefreshData();
 
         public void BeginInit() { }
-        public void EndInit() { }
+        public void EndInit() => RefreshData();
     }
 
     public delegate void CustomColumnDataEventHandler(object sender, CustomColumnDataEventArgs e);
 
     public class CustomColumnDataEventArgs : EventArgs
     {
-        internal CustomColumnDataEventArgs(GridColumn column, int listSourceRowIndex, object row)
+        internal CustomColumnDataEventArgs(GridColumn column, object row)
         {
             Column = column;
-            ListSourceRowIndex = listSourceRowIndex;
             Row = row;
         }
 
         public GridColumn Column { get; }
-        public int ListSourceRowIndex { get; }
         public object Row { get; }
-        public bool IsGetData => true;
         public object Value { get; set; }
     }
 }
@@ -380,7 +377,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 return test ? iif.Groups[4].Value : iif.Groups[5].Value;
             }
             if (column.UnboundType == UnboundColumnType.Bound) return null;
-            var e = new CustomColumnDataEventArgs(column, rowHandle, row);
+            var e = new CustomColumnDataEventArgs(column, row);
             CustomUnboundColumnData?.Invoke(this, e);
             return e.Value;
         }

@@ -59,7 +59,6 @@ namespace DevExpress.XtraEditors.Controls
             OnChanged();
         }
 
-        public int IndexOf(T item) => items.IndexOf(item);
         public IEnumerator<T> GetEnumerator() => items.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => items.GetEnumerator();
     }

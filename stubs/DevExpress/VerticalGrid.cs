@@ -40,7 +40,6 @@ namespace DevExpress.XtraVerticalGrid.Rows
     {
         private readonly List<BaseRow> rows = new List<BaseRow>();
 
-        public int Count => rows.Count;
         public BaseRow this[int index] => rows[index];
         internal void Add(BaseRow row) => rows.Add(row);
         public IEnumerator<BaseRow> GetEnumerator() => rows.GetEnumerator();
@@ -96,7 +95,7 @@ namespace DevExpress.XtraVerticalGrid
     public class PropertyGridControl : Control, ISupportInitialize
     {
         private readonly TableLayoutPanel table = new TableLayoutPanel { Dock = DockStyle.Fill, AutoScroll = true, ColumnCount = 2 };
-        private readonly List<Action> refreshers = new List<Action>();
+        private readonly Dictionary<EditorRow, Action> refreshers = new Dictionary<EditorRow, Action>();
         private object _selectedObject;
 
         public PropertyGridControl() => Controls.Add(table);
@@ -148,7 +147,7 @@ namespace DevExpress.XtraVerticalGrid
         {
             PropertyInfo property = _selectedObject.GetType().GetProperty(row.Properties.FieldName);
             property.SetValue(_selectedObject, value == null ? null : TypeDescriptor.GetConverter(property.PropertyType).ConvertFrom(null, null, value.ToString()));
-            refreshers.ForEach(r => r());
+            RefreshEditors();
         }
 
         private void BuildEditor(EditorRow row, Panel host)
@@ -171,14 +170,19 @@ namespace DevExpress.XtraVerticalGrid
                 box.Validated += (s, e) => SetCellValue(row, box.Text);
                 host.Controls.Add(box);
             }
-            refreshers.Add(refresh);
+            refreshers[row] = refresh;
             refresh();
+        }
+
+        private void RefreshEditors()
+        {
+            foreach (Action refresh in refreshers.Values) refresh();
         }
 
         protected override void OnVisibleChanged(EventArgs e)
         {
             base.OnVisibleChanged(e);
-            if (Visible) refreshers.ForEach(r => r());
+            if (Visible) RefreshEditors();
         }
 
         public void BeginInit() { }
