@@ -58,7 +58,7 @@ namespace E_DONUSUM
             {
                 ProgramKodu = "EDONUSUM",
                 ProgramAciklamasi = Constants.FormTitle,
-                ProgramVersiyonu = Application.ProductVersion,
+                ProgramVersiyonu = typeof(Program).Assembly.GetName().Version.ToString(),
                 ProgramGuncellemeKlasoru = "edonusum",
                 CalismaSekli = SolretorProgramCalismaSekli.Gorsel
             };
