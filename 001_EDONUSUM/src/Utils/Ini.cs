@@ -49,7 +49,7 @@ namespace E_DONUSUM.Utils
                 {
                     if (KeyName(line) is string k && SameName(k, key))
                     {
-                        lines[i] = entry;
+                        lines[i] = k + "=" + value;
                         File.WriteAllLines(path, lines, new UTF8Encoding(false));
                         return;
                     }
