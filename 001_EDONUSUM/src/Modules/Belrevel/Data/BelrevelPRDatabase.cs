@@ -24,12 +24,12 @@ namespace E_DONUSUM.Modules.Belrevel.Data
             // months without a table add nothing.
             var dates = options.GetDates();
             return dates
-                .Select(x => FindByDate(x, options.IslenenleriGosterme))
+                .Select(x => FindByDate(x, options.IslenenleriGosterme, options.IslenenCariGosterme))
                 .SelectMany(x => x)
                 .ToList();
         }
 
-        public List<PR> FindByDate(BelrevelDispatchListDateOptions dateOptions, bool IslenenleriGosterme)
+        public List<PR> FindByDate(BelrevelDispatchListDateOptions dateOptions, bool IslenenleriGosterme, bool IslenenCariGosterme = false)
         {
             if (dateOptions == null) throw new ArgumentNullException("dateOptions");
 
@@ -55,10 +55,12 @@ WHERE YEAR = {2} AND
       MONTH = {3} AND
       (DAY BETWEEN {4} AND {5})
       {6}
+      {7}
 ORDER BY CONVERT(datetime, [DATE], 104), [TIME]",
                     dateOptions.Month, dateOptions.Year,
                     dateOptions.Year, dateOptions.Month,
-                    dateOptions.StartDay, dateOptions.EndDay, IslenenleriGosterme ? "AND [DESC8] = ''" : string.Empty);
+                    dateOptions.StartDay, dateOptions.EndDay, IslenenleriGosterme ? "AND [DESC8] = ''" : string.Empty,
+                    IslenenCariGosterme ? "AND [DESC7] = ''" : string.Empty);
             return _database.ExecuteList<PR>(sql);
         }
 
@@ -73,7 +75,7 @@ ORDER BY CONVERT(datetime, [DATE], 104), [TIME]",
 
         public void IrsaliyeFisReferansiniGuncelleCari(int year, int month, int id, int stficheRef)
         {
-            // This writes DESC7, which the list query never filters on.
+            // This writes DESC7, which the list query filters on when the Cari box is checked.
             var sql = string.Format("UPDATE END_PR{0}{1} SET DESC7 = '{2}' WHERE NUMBER = {3}", month, year, stficheRef,
                 id);
             _database.ExecuteNonQuery(sql);

@@ -1035,7 +1035,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
             else
             {
                 // This is the wholesale counterpart. It reads DESC7 and looks up the voucher in
-                // the current period context.
+                // the wholesale firm and period of the parameters, where the transfer wrote it.
                 var selectedDispatch = rows.Select(x => (PR)gridView1.GetRow(x)).Where(x => !string.IsNullOrWhiteSpace(x.DESC7)).ToList();
                 if (selectedDispatch.Count == 0)
                 {
@@ -1043,7 +1043,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                 }
                 else
                 {
-                    var localMessages = selectedDispatch.Select(x => $"İrsaliye No: {x.NUMBER} → Logo Fiş No: {Program.PeriodContext.STFICHE.ReferansIleBul(int.Parse(x.DESC7))?.FICHENO ?? "Silinmiş"}").ToList();
+                    var localMessages = selectedDispatch.Select(x => $"İrsaliye No: {x.NUMBER} → Logo Fiş No: {Program.LogoContext.GetFirmContext(BelrevelParameters.FirmNumber).GetPeriodContext(BelrevelParameters.PeriodNumber).STFICHE.ReferansIleBul(int.Parse(x.DESC7))?.FICHENO ?? "Silinmiş"}").ToList();
 
                     var error = new InfoForm();
                     error.SetInformation(string.Join(Environment.NewLine, localMessages));

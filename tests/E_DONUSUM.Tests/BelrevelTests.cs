@@ -1,0 +1,211 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Windows.Forms;
+using DevExpress.XtraBars;
+using DevExpress.XtraEditors;
+using DevExpress.XtraGrid.Views.Grid;
+using E_DONUSUM.Data;
+using E_DONUSUM.Forms;
+using E_DONUSUM.Modules.Belrevel.Data;
+using E_DONUSUM.Modules.Belrevel.Forms;
+using E_DONUSUM.Modules.Belrevel.Models;
+using E_DONUSUM.Utils;
+using Logo.Models;
+using Xunit;
+
+namespace E_DONUSUM.Tests
+{
+    /// <summary>
+    /// The Belrevel module (jobs 30-36) as MainForm opens it, against the SQL stand-in's BELREVEL
+    /// and LOGO databases. Each test makes its own notes in END_PR{month}{year} of this and the
+    /// previous month, and its own Logo cards, items and number templates.
+    /// </summary>
+    [Collection("Program")]
+    public class BelrevelTests
+    {
+        static readonly Random Random = new Random();
+        static readonly DateTime Today = DateTime.Now.Date;
+        static readonly string OperatorsFile = Path.Combine(ProgramFixture.Dir, "belrevel_operators.solretor");
+
+        readonly int _cust = Next(), _recipe = Next(), _driver = Next();
+        readonly string _p = new string(Enumerable.Range(0, 3).Select(_ => (char)('A' + Next() % 26)).ToArray());
+
+        public BelrevelTests()
+        {
+            ProgramFixture.WriteSettings();
+            Assert.Null(Program.LogoBilgileriniAyarla());
+            File.Delete(Path.Combine(ProgramFixture.Dir, "belrevel.ini"));
+            BelrevelParameters.DataSource = "127.0.0.1," + ProgramFixture.SqlPort;
+            BelrevelParameters.UserID = "sa";
+            BelrevelParameters.Password = "sa";
+            BelrevelParameters.InitialCatalog = "BELREVEL";
+            BelrevelParameters.CariHesapEslestirmeAlani = BelrevelCariHesapEslestirmeAlani.Kod;
+            BelrevelParameters.MalzemeEslestirmeAlani = BelrevelMalzemeEslestirmeAlani.Kod;
+            BelrevelParameters.FirmaVergiNo = "1234567890";
+            BelrevelParameters.Operator = "OPERATÖR " + _p;
+            BelrevelParameters.FirmNumber = 2;
+            BelrevelParameters.PeriodNumber = 1;
+            Sql("INSERT INTO END_CUSTOMER (NUMBER, NAME) VALUES (@p0, @p1)", _cust, "MÜŞTERİ " + _p);
+            Sql("INSERT INTO END_DRIVER (NUMBER, NAME, CODE, GSM) VALUES (@p0, 'ALİ', 'KAYA', '12345678901')", _driver);
+        }
+
+        static int Next()
+        {
+            lock (Random) return Random.Next(100000, 999999);
+        }
+
+        static void Sql(string sql, params object[] args)
+        {
+            using (var conn = new SqlConnection(BelrevelParameters.ConnectionString))
+            using (var cmd = new SqlCommand(sql, conn))
+            {
+                for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i]);
+                conn.Open();
+                cmd.ExecuteNonQuery();
+            }
+        }
+
+        static string Scalar(string sql, params object[] args)
+        {
+            using (var conn = new SqlConnection(BelrevelParameters.ConnectionString))
+            using (var cmd = new SqlCommand(sql, conn))
+            {
+                for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i]);
+                conn.Open();
+                return cmd.ExecuteScalar()?.ToString();
+            }
+        }
+
+        static string Table(DateTime day) => $"END_PR{day.Month}{day.Year}";
+
+        /// <summary>A note of the customer, recipe and driver of this test, on day.</summary>
+        int Note(DateTime day, string address = null, string desc8 = "", string desc7 = "")
+        {
+            if (Scalar("SELECT COUNT(*) FROM sys.tables WHERE name = @p0", Table(day)) == "0")
+                Sql($"CREATE TABLE {Table(day)} (NUMBER int NOT NULL PRIMARY KEY, DATE nvarchar(40), DAY int, MONTH int, YEAR int, TIME nvarchar(40), " +
+                    "DELIV_TYPE nvarchar(40), RECIPE int, RECIPE_NAME nvarchar(64), RECIPE_CODE nvarchar(24), CUST_NO int, CUST_NAME nvarchar(120), CUST_SITE nvarchar(40), " +
+                    "CUST_AREA nvarchar(40), CUST_DELIV_ADDR nvarchar(140), DRIV_NO int, DRIV_NAME nvarchar(120), TRUCK_L_T nvarchar(100), P_DRIV_PUMP_LICENSE_TAG nvarchar(40), " +
+                    "GRD nvarchar(24), WCR nvarchar(24), QUANTITY real, DESC7 nvarchar(40), DESC8 nvarchar(40))");
+            int number = Next();
+            Sql($"INSERT INTO {Table(day)} (NUMBER, DATE, DAY, MONTH, YEAR, TIME, DELIV_TYPE, RECIPE, RECIPE_NAME, RECIPE_CODE, CUST_NO, CUST_NAME, CUST_SITE, CUST_AREA, " +
+                "CUST_DELIV_ADDR, DRIV_NO, DRIV_NAME, TRUCK_L_T, P_DRIV_PUMP_LICENSE_TAG, GRD, WCR, QUANTITY, DESC7, DESC8) " +
+                "VALUES (@p0, @p1, @p2, @p3, @p4, '10:30', 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ANKARA', 'ÇANKAYA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
+                "'06 PMP 1', 'C30/37', '0,50', 8.5, @p10, @p11)",
+                number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, _recipe, _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8);
+            return number;
+        }
+
+        /// <summary>The END_DELA row that gives address's ship-to code.</summary>
+        void Dela(string address) => Sql("INSERT INTO END_DELA (NUMBER, CUST_NUMBER, ADDRESS, TEL, FAX) VALUES (@p0, @p1, @p2, '3120000000', '06100-0')", Next(), _cust, address);
+
+        /// <summary>Card, item and main unit of this test in firm nr; the card's LOGICALREF.</summary>
+        int LogoCards(int nr)
+        {
+            var firm = Program.LogoContext.GetFirmContext(nr);
+            var unit = new LG_FFF_UNITSETL { UNITSETREF = _recipe, CODE = "M3", NAME = "METREKÜP", GLOBALCODE = "MTQ", MAINUNIT = 1 };
+            firm.UNITSETL.Ekle(unit);
+            firm.ITEMS.Ekle(new LG_FFF_ITEMS { CODE = _recipe.ToString(), NAME = "C30 BETON " + _p, UNITSETREF = _recipe, VAT = 20 });
+            var card = new LG_FFF_CLCARD { CODE = _cust.ToString(), DEFINITION_ = "MÜŞTERİ " + _p, EDINO = _p, ACCEPTEINV = 1, CITY = "ANKARA", COUNTRY = "TÜRKİYE" };
+            firm.CLCARD.Ekle(card);
+            return card.LOGICALREF;
+        }
+
+        /// <summary>A number template of firm nr; the FicheNumbers property of that firm's period 1 points at it.</summary>
+        L_LDOCNUM Template(int nr, string property, string first, string last)
+        {
+            var template = new L_LDOCNUM { FIRMNR = (short)nr, DOCTYP = 4, FIRSTNUM = first, LASTASGND = last, EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
+            Program.LogoContext.LDOCNUM.Ekle(template);
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{nr}_1.txt"), $"[FICHE]\n{property}={template.LOGICALREF}\n");
+            return template;
+        }
+
+        /// <summary>
+        /// Opens the list as MainForm's Belrevel button does and runs drive on it; the forms that
+        /// open meanwhile get the answers. Returns every form seen, the list first.
+        /// </summary>
+        static List<string> Open(Action<FormBelrevelDispatchList> drive, params Action<Form>[] answers)
+        {
+            Exception error = null;
+            var main = new MainForm();
+            Action<Form> first = f =>
+            {
+                try { drive((FormBelrevelDispatchList)f); }
+                catch (Exception e) { error = e; }
+                f.Close();
+            };
+            var seen = Dialogs.Run(() => Ui.Handler(main, "btnModulBelrevelAktarim_ItemClick"), new[] { first }.Concat(answers).ToArray());
+            if (error != null) throw new Exception(error.Message, error);
+            return seen;
+        }
+
+        static GridView Grid(FormBelrevelDispatchList form) => Ui.Field<GridView>(form, "gridView1");
+
+        static List<PR> Rows(FormBelrevelDispatchList form) => Enumerable.Range(0, Grid(form).RowCount).Select(i => (PR)Grid(form).GetRow(i)).ToList();
+
+        static void Select(FormBelrevelDispatchList form, params int[] numbers)
+        {
+            var grid = Grid(form);
+            grid.ClearSelection();
+            for (int i = 0; i < grid.RowCount; i++)
+                if (numbers.Contains(((PR)grid.GetRow(i)).NUMBER)) grid.SelectRow(i);
+            Assert.Equal(numbers.Length, grid.GetSelectedRows().Length);
+        }
+
+        /// <summary>Listele with the filter dialog answered: the dates and the two hide boxes.</summary>
+        static Action<Form> Filter(DateTime? start, DateTime? end, bool hidePosted, bool hideCari) => f =>
+        {
+            Ui.Field<DateEdit>(f, "deStartDate").EditValue = start;
+            Ui.Field<DateEdit>(f, "deEndDate").EditValue = end;
+            Ui.Field<CheckEdit>(f, "ceIslenenleriGosterme").Checked = hidePosted;
+            Ui.Field<CheckEdit>(f, "cbIslenenCariGosterme").Checked = hideCari;
+            Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+            if (f.DialogResult != DialogResult.OK) f.Close();
+        };
+
+        static LG_FFF_PP_STFICHE Fiche(int nr, string reference) =>
+            Program.LogoContext.GetFirmContext(nr).GetPeriodContext(1).STFICHE.ReferansIleBul(int.Parse(reference));
+
+        [Fact]
+        public void Listele_SpansTwoMonths_HidesPostedWhenAsked_RefusesEmptyDates()
+        {
+            var lastMonth = Today.AddMonths(-1);
+            int old = Note(lastMonth), today = Note(Today), posted = Note(Today, desc8: "1"), cari = Note(Today, desc7: "1");
+            List<PR> first = null, all = null, unposted = null, again = null;
+            var seen = Open(form =>
+            {
+                first = Rows(form);
+                Ui.Handler(form, "btnList_ItemClick");
+                all = Rows(form);
+                Ui.Handler(form, "btnList_ItemClick");
+                unposted = Rows(form);
+                Ui.Handler(form, "btnList_ItemClick");
+                Ui.Handler(form, "btnYenile_ItemClick");
+                again = Rows(form);
+            }, Filter(lastMonth, Today, false, false), Filter(lastMonth, Today, true, true), Filter(null, Today, false, false), Dialogs.Ok);
+
+            Assert.Equal(5, seen.Count);
+            Assert.Contains("Tarih alanları gereklidir", seen[4]);
+            Assert.Equal(new[] { today, cari }, first.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
+            Assert.Equal(new[] { old, today, posted, cari }, all.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
+            Assert.Equal(new[] { old, today }, unposted.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
+            Assert.Equal(unposted.Select(x => x.NUMBER), again.Select(x => x.NUMBER));
+            Assert.Equal("ALİ VELİ KAYA", all.Single(x => x.NUMBER == old).DRIV_NAME);
+        }
+
+        [Fact]
+        public void WrongConnection_WarnsAndOpensTheSettings()
+        {
+            BelrevelParameters.Password = "yanlis";
+
+            var seen = Dialogs.Run(() => Ui.Handler(new MainForm(), "btnModulBelrevelAktarim_ItemClick"), Dialogs.Ok, Dialogs.Close, Dialogs.Close);
+
+            Assert.Contains("Veritabanı ayarlarında hata var", seen[0]);
+            Assert.StartsWith("FormBelrevelDbSettings|", seen[1]);
+            Assert.StartsWith("FormBelrevelDispatchList|", seen[2]);
+        }
+    }
+}
