@@ -197,6 +197,81 @@ namespace E_DONUSUM.Tests
         }
 
         [Fact]
+        public void Aktar_EDispatch_BuildsFicheLineDriverAddressAndSquareCode_AndMarksDesc8()
+        {
+            int card = LogoCards(1);
+            Program.FirmContext.SHIPINFO.Ekle(new LG_FFF_SHIPINFO { CLIENTREF = card, CODE = "M" + _p, NAME = "MERKEZ " + _p, TITLE = "MERKEZ " + _p });
+            string longAddress = "UZUN ADRES BAŞLIĞI YİRMİ DÖRT " + _p;
+            Dela("YENİ " + _p);
+            Dela(longAddress);
+            var template = Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            int found = Note(Today, "MERKEZ " + _p), fromDela = Note(Today, "YENİ " + _p), tooLong = Note(Today, longAddress);
+
+            var seen = Open(form =>
+            {
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Select(form, found, fromDela, tooLong);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Assert.Equal(Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", found), Rows(form).Single(x => x.NUMBER == found).DESC8);
+            }, Dialogs.Close, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("adres başlığı 24 karakteri geçmemelidir. Adres başlığı: " + longAddress, seen[1]);
+            Assert.Contains("2/3 adet irsaliye Logo'ya işlenebilir?", seen[2]);
+            Assert.Contains("2 adet irsaliye Logo'ya işlendi", seen[3]);
+            Assert.Equal("", Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", tooLong));
+
+            var first = Program.PeriodServiceContext.Dispatch.StokFisiBul(int.Parse(Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", found)), true, true, true, true, true, true, true);
+            Assert.Equal(_p + "000000001", first.FICHENO);
+            Assert.Equal(STFICHE_TRCODE.E_Despatch_Voucher, first.TRCODE);
+            Assert.Equal(1, first.EDESPATCH);
+            Assert.Equal(card, first.CLIENTREF);
+            Assert.Equal("MERKEZ " + _p, first.SHIPINFO.NAME);
+            Assert.Equal(new[] { "ALİ VELİ", "KAYA", "12345678901", "06 ABC 123" },
+                new[] { first.EINVOICEDET.DRIVERNAME1, first.EINVOICEDET.DRIVERSURNAME1, first.EINVOICEDET.DRIVERTCKNO1, first.EINVOICEDET.PLATENUM1 });
+            Assert.Equal(8.5, Assert.Single(first.STLINES).AMOUNT);
+            Assert.Equal(_recipe.ToString(), first.STLINES[0].ITEMS.CODE);
+            var squareCode = Encoding.UTF8.GetString(first.DetayliBilgi.LDATA);
+            Assert.Contains("<VKN>1234567890</VKN><IRSALIYENO>" + first.FICHENO + "</IRSALIYENO>", squareCode);
+            Assert.Contains("<PLAKA>06 ABC 123</PLAKA>", squareCode);
+
+            var second = Program.PeriodServiceContext.Dispatch.StokFisiBul(int.Parse(Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", fromDela)), false, false, false, false, true, false, false);
+            Assert.Equal(_p + "000000002", second.FICHENO);
+            Assert.Equal(new[] { "YENİ " + _p, "YENİ " + _p, "3120000000", "06100", "ANKARA" },
+                new[] { second.SHIPINFO.CODE, second.SHIPINFO.NAME, second.SHIPINFO.TCKNO, second.SHIPINFO.POSTCODE, second.SHIPINFO.TOWN });
+            Assert.Equal(_p + "000000002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
+        }
+
+        [Fact]
+        public void Aktar_Both_EDispatchInFirstFirm_ThenSecondFirmWithDesc7_AndBackOnTheFirst()
+        {
+            LogoCards(1);
+            LogoCards(2);
+            Dela("ŞANTİYE " + _p);
+            Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            Template(2, "ToptanSatisIrsaliyesi", _p + "000000001", _p + "000000001");
+            BelrevelParameters.CariAktarmi = true;
+            int note = Note(Today, "ŞANTİYE " + _p);
+
+            var seen = Open(form =>
+            {
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Select(form, note);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+            }, Dialogs.Yes, Dialogs.Ok, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(5, seen.Count);
+            Assert.Contains("1 adet irsaliye Logo'ya işlendi", seen[4]);
+            var eDispatch = Fiche(1, Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", note));
+            var wholesale = Fiche(2, Scalar($"SELECT DESC7 FROM {Table(Today)} WHERE NUMBER = @p0", note));
+            Assert.Equal(_p + "000000001", eDispatch.FICHENO);
+            Assert.Equal(_p + "000000001", wholesale.FICHENO);
+            Assert.Equal("ŞANTİYE " + _p, Program.LogoContext.GetFirmContext(2).SHIPINFO.ReferansIleBul(wholesale.SHIPINFOREF).CODE);
+            Assert.Equal(1, (int)Program.CAPIFIRM.NR);
+            Assert.Equal(1, Program.FirmContext.FirmNumber);
+            Assert.Equal(1, LogoDbSettings.FirmNumber);
+        }
+
+        [Fact]
         public void WrongConnection_WarnsAndOpensTheSettings()
         {
             BelrevelParameters.Password = "yanlis";
