@@ -44,6 +44,7 @@
         </table>
 
         <table>
+          <tr><th>Sevk Yeri</th><td><xsl:value-of select="cac:AdditionalDocumentReference[cbc:DocumentType = 'ADRES']/cbc:ID"/></td></tr>
           <tr><th>Sevk Adresi</th><td><xsl:apply-templates select="cac:Shipment/cac:Delivery/cac:DeliveryAddress"/></td></tr>
           <tr><th>Taşıyıcı</th><td><xsl:value-of select="cac:Shipment/cac:Delivery/cac:CarrierParty/cac:PartyIdentification/cbc:ID"/></td></tr>
           <xsl:for-each select="cac:Shipment/cac:ShipmentStage/cac:DriverPerson">
