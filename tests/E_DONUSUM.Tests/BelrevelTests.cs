@@ -272,6 +272,120 @@ namespace E_DONUSUM.Tests
         }
 
         [Fact]
+        public void LogoFisNoGoster_ShowsTheFicheOfDesc8_AndCariTheSecondFirmsOfDesc7()
+        {
+            var inFirst = new LG_FFF_PP_STFICHE { FICHENO = _p + "-1", DATE_ = Today, GUID = Guid.NewGuid().ToString() };
+            var inSecond = new LG_FFF_PP_STFICHE { FICHENO = _p + "-2", DATE_ = Today, GUID = Guid.NewGuid().ToString() };
+            Program.PeriodContext.STFICHE.Ekle(inFirst);
+            Program.LogoContext.GetFirmContext(2).GetPeriodContext(1).STFICHE.Ekle(inSecond);
+            int posted = Note(Today, desc8: inFirst.LOGICALREF.ToString()), deleted = Note(Today, desc8: "999999999");
+            int cari = Note(Today, desc7: inSecond.LOGICALREF.ToString()), none = Note(Today);
+
+            var seen = Open(form =>
+            {
+                Ui.Handler(form, "btnList_ItemClick");
+                Select(form, posted, deleted, none);
+                Ui.Handler(form, "btnLogoFisNoGoster_ItemClick");
+                Select(form, cari, posted);
+                Ui.Handler(form, "btnLogoFisNoGosterCari_ItemClick");
+                Select(form, none);
+                Ui.Handler(form, "btnLogoFisNoGoster_ItemClick");
+            }, Filter(Today, Today, false, false));
+
+            Assert.Contains($"İrsaliye No: {posted} → Logo Fiş No: {_p}-1", seen[2]);
+            Assert.Contains($"İrsaliye No: {deleted} → Logo Fiş No: Silinmiş", seen[2]);
+            Assert.DoesNotContain($"İrsaliye No: {none} ", seen[2]);
+            Assert.EndsWith($"İrsaliye No: {cari} → Logo Fiş No: {_p}-2", seen[3]);
+            Assert.Contains("Seçili irsaliyeler içinde Logo'ya işlenen bir kayıt bulunmuyor", seen[4]);
+        }
+
+        [Fact]
+        public void Yazdir_ShowsOnePostedNoteAsTheEDispatchPage_WithTheOperator()
+        {
+            int card = LogoCards(1);
+            Program.FirmContext.SHIPINFO.Ekle(new LG_FFF_SHIPINFO { CLIENTREF = card, CODE = "M" + _p, NAME = "MERKEZ " + _p, TITLE = "MERKEZ " + _p, ADDR1 = "ETİMESGUT" });
+            Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            int note = Note(Today, "MERKEZ " + _p), other = Note(Today);
+
+            var seen = Open(form =>
+            {
+                Select(form, note, other);
+                Ui.Handler(form, "btnPrint_ItemClick");
+                Select(form, note);
+                Ui.Handler(form, "btnPrint_ItemClick");
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Ui.Handler(form, "btnPrint_ItemClick");
+            }, Dialogs.Ok, Dialogs.Ok, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("1 adet satır seçili olmalıdır", seen[1]);
+            Assert.Contains("İşlenmeyen irsaliyeler yazdırılamaz", seen[2]);
+            Assert.StartsWith("FormViewXslt|", seen[5]);
+            var xml = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "moduller", "eirsaliye", "eirsaliye.xml"));
+            Assert.Contains("beton_barcode.png", xml);
+            var html = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "index.html"));
+            Assert.Contains(_p + "000000001", html);
+            Assert.Contains("MERKEZ " + _p, html);
+            Assert.Matches(@"<th>Operatör</th>\s*<td>OPERATÖR " + _p + "</td>", html);
+            Assert.Matches(@"<th>Şoför</th>\s*<td>ALİ VELİ KAYA</td>", html);
+        }
+
+        [Fact]
+        public void VeritabaniAyarlari_TestsTheConnection_ThenSavesBelrevelIni()
+        {
+            BelrevelParameters.InitialCatalog = "";
+            string shown = null;
+            var seen = Open(form => Ui.Handler(form, "btnSettings_ItemClick"), f =>
+            {
+                shown = Ui.Field<TextEdit>(f, "teDataSource").Text;
+                Ui.Field<TextEdit>(f, "tePassword").Text = "yanlis";
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                Ui.Field<TextEdit>(f, "tePassword").Text = "sa";
+                Ui.Field<SimpleButton>(f, "btnLoadDatabases").PerformClick();
+                Ui.Field<ComboBoxEdit>(f, "cbBelrevelDatabase").SelectedItem = "BELREVEL";
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            }, Dialogs.Ok, Dialogs.Ok);
+
+            Assert.Equal("127.0.0.1," + ProgramFixture.SqlPort, shown);
+            Assert.StartsWith("MessageBoxForm|Hata|Login failed", seen[2]);
+            Assert.Contains("Veritabanı bilgileri kaydedildi", seen[3]);
+            Assert.Equal("BELREVEL", BelrevelParameters.InitialCatalog);
+            Assert.Equal("sa", BelrevelParameters.Password);
+        }
+
+        [Fact]
+        public void Parametreler_SavesBelrevelIni_TheOperatorList_AndCopiesTheTemplatesToTheSecondFirm()
+        {
+            BelrevelParameters.FirmNumber = 1;
+            File.WriteAllLines(OperatorsFile, new[] { "ESKİ OPERATÖR" });
+            var template = Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            File.Delete(Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt"));
+            string shownOperator = null;
+
+            var seen = Open(form => Ui.Handler(form, "btnParametreler_ItemClick"), f =>
+            {
+                shownOperator = Ui.Field<ComboBoxEdit>(f, "cbOperator").Text;
+                var firm = Ui.Field<ComboBoxEdit>(f, "cbFirm");
+                firm.SelectedItem = firm.Properties.Items.Cast<L_CAPIFIRM>().Single(x => x.NR == 2);
+                Ui.Field<ComboBoxEdit>(f, "cbOperator").Text = "YENİ OPERATÖR " + _p;
+                Ui.Field<CheckEdit>(f, "cboxCariAktarma").Checked = true;
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            }, Dialogs.Ok);
+
+            Assert.Contains("Parametreler kaydedildi", seen[2]);
+            Assert.Equal("OPERATÖR " + _p, shownOperator);
+            Assert.Equal(new[] { "ESKİ OPERATÖR", "YENİ OPERATÖR " + _p }, File.ReadAllLines(OperatorsFile));
+            Assert.Equal("YENİ OPERATÖR " + _p, BelrevelParameters.Operator);
+            Assert.True(BelrevelParameters.CariAktarmi);
+            Assert.Equal(new[] { 2, 1 }, new[] { BelrevelParameters.FirmNumber, BelrevelParameters.PeriodNumber });
+            Assert.Contains("EIrsaliye=" + template.LOGICALREF, File.ReadAllLines(Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt")));
+            Assert.Equal(1, (int)Program.CAPIFIRM.NR);
+            Assert.Equal(1, LogoDbSettings.FirmNumber);
+        }
+
+        [Fact]
         public void WrongConnection_WarnsAndOpensTheSettings()
         {
             BelrevelParameters.Password = "yanlis";
