@@ -83,7 +83,7 @@ namespace E_DONUSUM.Tests
         static string Table(DateTime day) => $"END_PR{day.Month}{day.Year}";
 
         /// <summary>A note of the customer, recipe and driver of this test, on day.</summary>
-        int Note(DateTime day, string address = null, string desc8 = "", string desc7 = "")
+        int Note(DateTime day, string address = null, string desc8 = "", string desc7 = "", int? cust = null, int? recipe = null)
         {
             if (Scalar("SELECT COUNT(*) FROM sys.tables WHERE name = @p0", Table(day)) == "0")
                 Sql($"CREATE TABLE {Table(day)} (NUMBER int NOT NULL PRIMARY KEY, DATE nvarchar(40), DAY int, MONTH int, YEAR int, TIME nvarchar(40), " +
@@ -95,7 +95,7 @@ namespace E_DONUSUM.Tests
                 "CUST_DELIV_ADDR, DRIV_NO, DRIV_NAME, TRUCK_L_T, P_DRIV_PUMP_LICENSE_TAG, GRD, WCR, QUANTITY, DESC7, DESC8) " +
                 "VALUES (@p0, @p1, @p2, @p3, @p4, '10:30', 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ANKARA', 'ÇANKAYA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
                 "'06 PMP 1', 'C30/37', '0,50', 8.5, @p10, @p11)",
-                number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, _recipe, _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8);
+                number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, recipe ?? _recipe, cust ?? _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8);
             return number;
         }
 
@@ -383,6 +383,73 @@ namespace E_DONUSUM.Tests
             Assert.Contains("EIrsaliye=" + template.LOGICALREF, File.ReadAllLines(Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt")));
             Assert.Equal(1, (int)Program.CAPIFIRM.NR);
             Assert.Equal(1, LogoDbSettings.FirmNumber);
+        }
+
+        [Fact]
+        public void Aktar_WantsAModeASelectionAndATemplateThatFollowsTheFiches()
+        {
+            LogoCards(1);
+            var stale = new LG_FFF_PP_STFICHE { TRCODE = STFICHE_TRCODE.E_Despatch_Voucher, FICHENO = _p + "000000005", DATE_ = Today, GUID = Guid.NewGuid().ToString() };
+            int note = Note(Today);
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=0\n");
+            LG_FFF_PP_STFICHE made = null;
+
+            var seen = Open(form =>
+            {
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Grid(form).ClearSelection();
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Select(form, note);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Template(1, "EIrsaliye", _p + "000000001", _p + "000000005");
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Program.PeriodContext.STFICHE.Ekle(stale);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                made = Fiche(1, Rows(form).Single(x => x.NUMBER == note).DESC8);
+            }, Dialogs.Ok, Dialogs.Ok, Dialogs.Ok, Dialogs.Close, Dialogs.Ok, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("E-Irsaliye ya da Cari işlenmesine işaret ediniz", seen[1]);
+            Assert.Contains("İrsaliye seçmelisiniz", seen[2]);
+            Assert.Contains("E-İrsaliye numara şablonu bulunamadı", seen[3]);
+            Assert.StartsWith("SettingsForm|", seen[4]);
+            Assert.Contains($"('{_p}000000005') ile bir kayıt bulunamadı", seen[5]);
+            Assert.Equal(_p + "000000006", made.FICHENO);
+        }
+
+        [Fact]
+        public void Aktar_ListsTheNotesItCannotMatch_AndWritesNothing()
+        {
+            LogoCards(1);
+            Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            int noCard = Note(Today, cust: Next()), noItem = Note(Today, recipe: Next()), noAddress = Note(Today, "BİLİNMEYEN " + _p), posted = Note(Today, desc8: "1");
+
+            var seen = Open(form =>
+            {
+                Ui.Handler(form, "btnList_ItemClick");
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Select(form, noCard, noItem, noAddress, posted);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+            }, Filter(Today, Today, false, false), Dialogs.Close, Dialogs.Ok);
+
+            Assert.Contains("numaralı cari için Logo'da eşleşme bulunamadı. İrsaliye No: " + noCard, seen[2]);
+            Assert.Contains("kodunda bir malzeme bulunamadı. İrsaliye No: " + noItem, seen[2]);
+            Assert.Contains($"'MÜŞTERİ {_p}' carisi için sevk adresi tanımı bulunamadı", seen[2]);
+            Assert.Contains(posted + " numaralı irsaliye zaten Logo'ya işlenmiş. Logo Referansı: 1", seen[2]);
+            Assert.Contains("Seçilenler arasında işlenebilecek irsaliye bulunmuyor", seen[3]);
+            Assert.Equal("0", Scalar($"SELECT COUNT(*) FROM {Table(Today)} WHERE DESC8 <> '' AND NUMBER IN ({noCard}, {noItem}, {noAddress})"));
+        }
+
+        [Fact]
+        public void ListDates_AreSplitIntoMonths_IncludingAnEndOnTheFirst()
+        {
+            string Slices(DateTime start, DateTime end) => string.Join(" ", new BelrevelDispatchListOptions { StartDate = start, EndDate = end }
+                .GetDates().Select(x => $"{x.Year}/{x.Month}:{x.StartDay}-{x.EndDay}"));
+
+            Assert.Equal("2026/1:15-31 2026/2:1-28 2026/3:1-10", Slices(new DateTime(2026, 1, 15), new DateTime(2026, 3, 10)));
+            Assert.Equal("2026/12:20-31 2027/1:1-1", Slices(new DateTime(2026, 12, 20), new DateTime(2027, 1, 1)));
+            Assert.Equal("2026/5:7-7", Slices(new DateTime(2026, 5, 7), new DateTime(2026, 5, 7)));
+            Assert.Equal("", Slices(new DateTime(2026, 5, 8), new DateTime(2026, 5, 7)));
         }
 
         [Fact]

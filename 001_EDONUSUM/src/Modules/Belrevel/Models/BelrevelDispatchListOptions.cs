@@ -44,9 +44,9 @@ namespace E_DONUSUM.Modules.Belrevel.Models
             }
             else if (StartDate.Date < EndDate.Date)
             {
-                // The loop stops once StartDate reaches EndDate. An EndDate at midnight on the 1st
-                // adds no entry for that month.
-                while (StartDate < EndDate)
+                // The loop stops once StartDate passes EndDate, so an EndDate on the 1st still
+                // adds that month's first day.
+                while (StartDate <= EndDate)
                 {
                     DateTime DateWithoutDays = new DateTime(StartDate.Year, StartDate.Month, 1);
                     DateTime nextMonth = DateWithoutDays.AddMonths(1);
