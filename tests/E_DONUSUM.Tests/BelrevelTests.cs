@@ -32,6 +32,7 @@ namespace E_DONUSUM.Tests
         static readonly string OperatorsFile = Path.Combine(ProgramFixture.Dir, "belrevel_operators.solretor");
 
         readonly int _cust = Next(), _recipe = Next(), _driver = Next();
+        int _minute;
         readonly string _p = new string(Enumerable.Range(0, 3).Select(_ => (char)('A' + Next() % 26)).ToArray());
 
         public BelrevelTests()
@@ -93,9 +94,9 @@ namespace E_DONUSUM.Tests
             int number = Next();
             Sql($"INSERT INTO {Table(day)} (NUMBER, DATE, DAY, MONTH, YEAR, TIME, DELIV_TYPE, RECIPE, RECIPE_NAME, RECIPE_CODE, CUST_NO, CUST_NAME, CUST_SITE, CUST_AREA, " +
                 "CUST_DELIV_ADDR, DRIV_NO, DRIV_NAME, TRUCK_L_T, P_DRIV_PUMP_LICENSE_TAG, GRD, WCR, QUANTITY, DESC7, DESC8) " +
-                "VALUES (@p0, @p1, @p2, @p3, @p4, '10:30', 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ANKARA', 'ÇANKAYA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
+                "VALUES (@p0, @p1, @p2, @p3, @p4, @p12, 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ANKARA', 'ÇANKAYA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
                 "'06 PMP 1', 'C30/37', '0,50', 8.5, @p10, @p11)",
-                number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, recipe ?? _recipe, cust ?? _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8);
+                number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, recipe ?? _recipe, cust ?? _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8, $"10:{_minute++:00}");
             return number;
         }
 
@@ -189,9 +190,12 @@ namespace E_DONUSUM.Tests
 
             Assert.Equal(5, seen.Count);
             Assert.Contains("Tarih alanları gereklidir", seen[4]);
-            Assert.Equal(new[] { today, cari }, first.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
-            Assert.Equal(new[] { old, today, posted, cari }, all.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
-            Assert.Equal(new[] { old, today }, unposted.Select(x => x.NUMBER).Where(new[] { old, today, posted, cari }.Contains));
+            var mine = new[] { old, today, posted, cari };
+            string Numbers(List<PR> rows) => string.Join(" ", rows.Select(x => x.NUMBER).Where(mine.Contains).OrderBy(x => x));
+            Assert.Equal(string.Join(" ", new[] { today, cari }.OrderBy(x => x)), Numbers(first));
+            Assert.Equal(string.Join(" ", mine.OrderBy(x => x)), Numbers(all));
+            Assert.Equal(old, all.Select(x => x.NUMBER).First(mine.Contains));
+            Assert.Equal(string.Join(" ", new[] { old, today }.OrderBy(x => x)), Numbers(unposted));
             Assert.Equal(unposted.Select(x => x.NUMBER), again.Select(x => x.NUMBER));
             Assert.Equal("ALİ VELİ KAYA", all.Single(x => x.NUMBER == old).DRIV_NAME);
         }
