@@ -641,9 +641,8 @@ namespace E_DONUSUM.Forms.CopyInvoice
                                 fisNumaraSablonu = settings.FicheNumbers.EArsivInternet;
                                 break;
                         }
-                        // The waybill template is looked up by the invoice type, not by the stock
-                        // fiche type.
-                        if (fatura.STFICHE != null) irsaliyeNumaraSablonu = settings.FicheNumbers.FaturaTuruIleBul(fatura.TRCODE);
+                        // The waybill template is looked up by the stock fiche type.
+                        if (fatura.STFICHE != null) irsaliyeNumaraSablonu = settings.FicheNumbers.StokFisiTuruIleBul(fatura.STFICHE.TRCODE);
                     }
 
                     Program.PeriodServiceContext.Invoice.Ekle(fatura, fisNumaraSablonu, irsaliyeNumaraSablonu);
