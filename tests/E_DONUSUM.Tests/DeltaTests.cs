@@ -83,10 +83,10 @@ namespace E_DONUSUM.Tests
             return card;
         }
 
-        /// <summary>A number template of the firm whose first number is the next one; set as the firm's template of the given kind.</summary>
+        /// <summary>A number template of the firm that has issued no number yet; set as the firm's template of the given kind.</summary>
         L_LDOCNUM Template(int firm, string kind)
         {
-            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, LASTASGND = p + "000", FIRSTNUM = p + "001", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
+            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, LASTASGND = firm + p + "001", FIRSTNUM = firm + p + "002", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
             Program.LogoContext.LDOCNUM.Ekle(template);
             File.WriteAllText(Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{firm}_1.txt"), $"[FICHE]\n{kind}={template.LOGICALREF}\n");
             return template;
@@ -122,6 +122,9 @@ namespace E_DONUSUM.Tests
             return form;
         }
 
+        /// <summary>"caption|message" of each modal form seen.</summary>
+        static List<string> Messages(List<string> seen) => seen.Select(x => x.Substring(x.IndexOf('|') + 1)).ToList();
+
         static string Opsiyon(long sevkNo, int i) => Sql($"SELECT Opsiyon{i} FROM SecondWeightLog WHERE SevkNo = @p0", sevkNo) as string;
 
         static LG_FFF_PP_STFICHE Fiche(int firm, string reference) =>
@@ -155,6 +158,146 @@ namespace E_DONUSUM.Tests
             Sql("UPDATE SecondWeightLog SET Opsiyon11 = '9' WHERE SevkNo = @p0", today);
             Click(form, "btnYenile");
             Assert.Equal(new[] { yesterday }, Mine(form));
+        }
+
+        [Fact]
+        public void Transfer_PostsAnEDispatch_WithDriverPlateAddressAndSquareCode_AndMarksTheWeighing()
+        {
+            var card = Logo(1);
+            var template = Template(1, "EIrsaliye");
+            long sevkNo = Weighing(1);
+            var form = Open(true, sevkNo);
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(new[] { "Dikkat|1 Adet irsaliye Logo'ya E-irsaliye Firmasına işlensin mi?", "Bilgi|1 adet irsaliye Logo'ya işlendi" }, Messages(seen));
+            var fiche = Fiche(1, Opsiyon(sevkNo, 12));
+            Assert.Equal(Rows(form).Single(x => x.SevkNo == sevkNo).Opsiyon12, Opsiyon(sevkNo, 12));
+            Assert.Equal(new object[] { "1" + p + "001", (short)1, STFICHE_TRCODE.GonderimIrsaliyesi, card.LOGICALREF, "TAS01" }, new object[] { fiche.FICHENO, fiche.EDESPATCH, fiche.TRCODE, fiche.CLIENTREF, fiche.SHPAGNCOD });
+            Assert.Equal("Şantiye " + p, fiche.SHIPINFO.TITLE);
+            Assert.Equal(19000, Assert.Single(fiche.STLINES).AMOUNT);
+            Assert.Equal("M" + p, fiche.STLINES[0].ITEMS.CODE);
+            Assert.Equal(new[] { "MEHMET", "DEMİR", "12345678950", "06 DLT 06" }, new[] { fiche.EINVOICEDET.DRIVERNAME1, fiche.EINVOICEDET.DRIVERSURNAME1, fiche.EINVOICEDET.DRIVERTCKNO1, fiche.EINVOICEDET.PLATENUM1 });
+            Assert.Contains($"<IRSALIYENO>1{p}001</IRSALIYENO>", Encoding.UTF8.GetString(fiche.DetayliBilgi.LDATA));
+            Assert.Equal("1" + p + "001", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
+        }
+
+        [Fact]
+        public void Transfer_ToTheSecondFirm_PostsAPaperDispatchThere_AndComesBackToTheFirstFirm()
+        {
+            Ini.Write("DELTA", "CariAktarmi", "1", DeltaParameters.INI_FILE_PATH);
+            var card = Logo(2);
+            Template(2, "ToptanSatisIrsaliyesi");
+            long sevkNo = Weighing(1);
+            var form = Open(false, sevkNo);
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(new[] { "Dikkat|1 Adet irsaliye Logo'ya Ticari Firmasına işlensin mi?", "Bilgi|1 adet irsaliye Logo'ya işlendi" }, Messages(seen));
+            Assert.Null(Opsiyon(sevkNo, 12));
+            var fiche = Fiche(2, Opsiyon(sevkNo, 11));
+            Assert.Equal(new object[] { "2" + p + "001", (short)0, card.LOGICALREF, 19.0 * 1000 }, new object[] { fiche.FICHENO, fiche.EDESPATCH, fiche.CLIENTREF, fiche.STLINES.Single().AMOUNT });
+            Assert.Equal(1, Program.FirmContext.FirmNumber);
+            Assert.Equal(1, LogoDbSettings.FirmNumber);
+        }
+
+        [Fact]
+        public void FicheNumbers_OfBothPostings_AreShown()
+        {
+            Ini.Write("DELTA", "CariAktarmi", "1", DeltaParameters.INI_FILE_PATH);
+            Logo(1);
+            Logo(2);
+            Template(1, "EIrsaliye");
+            Template(2, "ToptanSatisIrsaliyesi");
+            long sevkNo = Weighing(1);
+            var form = Open(true, sevkNo);
+            Assert.Equal(4, Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok, Dialogs.Yes, Dialogs.Ok).Count);
+
+            Assert.Contains($"İrsaliye No: {sevkNo} → Logo Fiş No: 1{p}001", Assert.Single(Click(form, "btnLogoFisNoGoster")));
+            Assert.Contains($"İrsaliye No: {sevkNo} → Logo Fiş No: 2{p}001", Assert.Single(Click(form, "btnLogoFisNoGosterCari")));
+        }
+
+        [Fact]
+        public void Print_ShowsThePostedEDispatch_WithItsSquareCode()
+        {
+            Logo(1);
+            Template(1, "EIrsaliye");
+            long sevkNo = Weighing(1), unposted = Weighing(2);
+            var form = Open(true, sevkNo);
+            Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+            var fiche = Fiche(1, Opsiyon(sevkNo, 12));
+
+            var seen = Click(form, "btnPrint");
+
+            Assert.StartsWith("FormViewXslt|", Assert.Single(seen));
+            var xml = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "moduller", "eirsaliye", "eirsaliye.xml"));
+            Assert.Contains(fiche.GUID, xml);
+            var html = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "index.html"));
+            Assert.Contains("1" + p + "001", html);
+            Assert.Matches($@"<th>Sevk No</th>\s*<td>{sevkNo}</td>", html);
+
+            Grid(form).ClearSelection();
+            Grid(form).SelectRow(Rows(form).FindIndex(x => x.SevkNo == unposted));
+            Assert.Equal(new[] { "Dikkat|İşlenmeyen irsaliyeler yazdırılamaz" }, Messages(Click(form, "btnPrint")));
+        }
+
+        [Fact]
+        public void Settings_ListTheDatabases_AndSaveOnlyAConnectionThatOpens()
+        {
+            var form = Open(false);
+            List<string> databases = null;
+            Action<Form> fill(string password) => f =>
+            {
+                Ui.Field<TextEdit>(f, "tePassword").Text = password;
+                Ui.Field<SimpleButton>(f, "btnLoadDatabases").PerformClick();
+                databases = Ui.Field<ComboBoxEdit>(f, "cbDeltaDatabase").Properties.Items.Cast<object>().Select(x => x.ToString()).ToList();
+                Ui.Field<ComboBoxEdit>(f, "cbDeltaDatabase").Text = "DELTA";
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            };
+            Ini.Write("DB", "InitialCatalog", "LOGO", DeltaParameters.INI_FILE_PATH);
+
+            var seen = Click(form, "btnSettings", fill("yanlis"));
+
+            Assert.Equal(3, seen.Count);
+            Assert.StartsWith("FormDeltaSettings|", seen[0]);
+            Assert.StartsWith("Hata|", Messages(seen)[1]);
+            Assert.StartsWith("Hata|", Messages(seen)[2]);
+            Assert.Empty(databases);
+            Assert.Equal("LOGO", DeltaDbSettings.InitialCatalog);
+
+            seen = Click(form, "btnSettings", fill("sa"));
+
+            Assert.Equal("Bilgi|Veritabanı bilgileri kaydedildi", Messages(seen)[1]);
+            Assert.Contains("DELTA", databases);
+            Assert.DoesNotContain("master", databases);
+            Assert.Equal("DELTA", DeltaDbSettings.InitialCatalog);
+        }
+
+        [Fact]
+        public void Parameters_AreSaved_AndTheFicheTemplatesCopiedToTheSecondFirm()
+        {
+            string second = Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt");
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), $"[FICHE]\nEIrsaliye={n}\n");
+            File.Delete(second);
+            Ini.Write("DB", "FirmNumber", "1", DeltaParameters.INI_FILE_PATH);
+            var form = Open(false);
+
+            var seen = Click(form, "btnParametreler", f =>
+            {
+                Ui.Field<TextEdit>(f, "teTasiyiciKodu").Text = "TAS" + n;
+                Ui.Field<CheckEdit>(f, "cboxCariAktarma").Checked = true;
+                var firms = Ui.Field<ComboBoxEdit>(f, "cbFirm");
+                firms.SelectedItem = firms.Properties.Items.Cast<L_CAPIFIRM>().Single(x => x.NR == 2);
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            });
+
+            Assert.Equal("Bilgi|Parametreler kaydedildi", Messages(seen)[1]);
+            Assert.Equal(new object[] { "TAS" + n, true, 2, 1 }, new object[] { DeltaParameters.TasiyiciKodu, DeltaParameters.CariAktarmi, DeltaParameters.FirmNumber, DeltaParameters.PeriodNumber });
+            Assert.Contains($"EIrsaliye={n}", File.ReadAllLines(second));
+            Assert.Equal(1, Program.FirmContext.FirmNumber);
+            Assert.Equal(1, LogoDbSettings.FirmNumber);
         }
     }
 }

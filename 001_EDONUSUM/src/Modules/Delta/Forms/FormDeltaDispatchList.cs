@@ -1113,7 +1113,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             }
 
             // Same as the e-dispatch lookup, but uses the paper reference in Opsiyon11. The lookup
-            // runs against the current period context.
+            // runs against the second firm and period, where the paper dispatch was posted.
             var dispatches = selectedRows.Select(x => (DELTA_IRSALIYELER)gridView1.GetRow(x)).Where(x => x.NetTarti.HasValue && !String.IsNullOrWhiteSpace(x.Opsiyon11)).ToList();
 
             if (dispatches.Count == 0)
@@ -1122,7 +1122,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                 return;
             }
 
-            var info = dispatches.Select(x => $"İrsaliye No: {x.SevkNo} → Logo Fiş No: {Program.PeriodContext.STFICHE.ReferansIleBul(int.Parse(x.Opsiyon11))?.FICHENO ?? "Silinmiş"}").ToList();
+            var info = dispatches.Select(x => $"İrsaliye No: {x.SevkNo} → Logo Fiş No: {Program.LogoContext.GetFirmContext(DeltaParameters.FirmNumber).GetPeriodContext(DeltaParameters.PeriodNumber).STFICHE.ReferansIleBul(int.Parse(x.Opsiyon11))?.FICHENO ?? "Silinmiş"}").ToList();
 
             var frm = new InfoForm();
             frm.SetInformation(string.Join(Environment.NewLine, info));
