@@ -183,6 +183,84 @@ namespace E_DONUSUM.Tests
         }
 
         [Fact]
+        public void Transfer_AShipToAddressNotInLogo_IsEnteredAndCreated_ButNotWithACodeOver24Characters()
+        {
+            var card = Logo(1);
+            Template(1, "EIrsaliye");
+            string longCode = "L" + p.PadRight(24, 'X');
+            long fresh = Weighing(1, site: "B" + p, status: null), tooLong = Weighing(2, site: longCode, status: null);
+            var form = Open(true, fresh, tooLong);
+            var entered = new List<string>();
+            Action<Form> address = f =>
+            {
+                entered.Add(Ui.Field<TextEdit>(f, "teKodu").Text + "|" + Ui.Field<TextEdit>(f, "teUnvan").Text);
+                Ui.Field<TextEdit>(f, "teAdres").Text = "Yeni Adres " + p;
+                Ui.Field<TextEdit>(f, "tellce").Text = "MERKEZ";
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+            };
+
+            var seen = Click(form, "btnTransferToLogo", address, address, Dialogs.Ok, Dialogs.Close, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(new[] { $"B{p}|Firma {p}", $"{longCode}|Firma {p}" }, entered);
+            Assert.Equal("Hata| Kodu 24 Karakter'den Büyük Olmamalı. ", Messages(seen)[2]);
+            Assert.Contains($"'Firma {p}' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.", seen[3]);
+            Assert.Equal("Dikkat|1/2 adet irsaliye Logo'ya işlenebilir?" + Environment.NewLine + "Devam etmek istiyor musunuz?", Messages(seen)[4]);
+            var created = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(card.LOGICALREF).Where(x => x.CODE != "A" + p).ToList();
+            Assert.Equal(new[] { "B" + p, "Yeni Adres " + p, "KASTAMONU", "MERKEZ" }, new[] { created.Single().CODE, created[0].ADDR1, created[0].CITY, created[0].TOWN });
+            Assert.Equal(created[0].LOGICALREF, Fiche(1, Opsiyon(fresh, 12)).SHIPINFOREF);
+            Assert.Null(Opsiyon(tooLong, 12));
+        }
+
+        [Fact]
+        public void Transfer_Refuses_WithoutARowAPostingKindOrASoundNumberTemplate()
+        {
+            Logo(1);
+            long sevkNo = Weighing(1);
+            var form = Open(true);
+            Assert.Equal(new[] { "Dikkat|İrsaliye seçmelisiniz" }, Messages(Click(form, "btnTransferToLogo")));
+
+            form = Open(false, sevkNo);
+            Assert.Equal(new[] { "Dikkat|E-Irsaliye ya da Cari işlenmesine işaret ediniz" }, Messages(Click(form, "btnTransferToLogo")));
+
+            form = Open(true, sevkNo);
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=0\n");
+            var seen = Click(form, "btnTransferToLogo");
+            Assert.Equal("Dikkat|Fiş şablon ayarları yapılmalıdır. E-İrsaliye numara şablonu bulunamadı.", Messages(seen)[0]);
+            Assert.StartsWith("SettingsForm|", seen[1]);
+
+            var template = Template(1, "EIrsaliye");
+            template.FIRSTNUM = "1" + p + "000";
+            Program.LogoContext.LDOCNUM.Guncelle(template);
+            seen = Click(form, "btnTransferToLogo");
+            Assert.StartsWith($"Hata|Fiş şablonundaki son eklenen irsaliye numarası ('1{p}001') ile bir kayıt bulunamadı.", Messages(seen).Single());
+            Assert.Null(Opsiyon(sevkNo, 12));
+        }
+
+        [Fact]
+        public void Transfer_StopsAtAWeighingWithoutAnItemCode_AndSkipsPostedOrUnmatchedOnes()
+        {
+            Logo(1);
+            Template(1, "EIrsaliye");
+            long noItem = Weighing(1, component: "Yok " + p);
+            var form = Open(true, noItem);
+            Assert.Equal(new[] { "Hata|Malzeme Kodu bulunamadı." }, Messages(Click(form, "btnTransferToLogo")));
+            Assert.Null(Opsiyon(noItem, 12));
+
+            Sql("INSERT INTO Firm (Ident, Name) VALUES (@p0, @p1)", "X" + p, "Başka " + p);
+            long posted = Weighing(2), unmatched = Weighing(3);
+            Sql("UPDATE SecondWeightLog SET Firm = @p0 WHERE SevkNo = @p1", "Başka " + p, unmatched);
+            form = Open(true, posted, unmatched);
+            Rows(form).Single(x => x.SevkNo == posted).Opsiyon12 = "5";
+
+            var seen = Click(form, "btnTransferToLogo");
+
+            Assert.Contains($"{posted} numaralı irsaliye zaten Logo'ya işlenmiş. Logo Referansı: 5", seen[0]);
+            Assert.Contains($"'X{p}' numaralı cari için Logo'da eşleşme bulunamadı. İrsaliye No: {unmatched}", seen[0]);
+            Assert.Equal("Dikkat|Seçilenler arasında işlenebilecek irsaliye bulunmuyor", Messages(seen)[1]);
+            Assert.Null(Opsiyon(unmatched, 12));
+        }
+
+        [Fact]
         public void Transfer_ToTheSecondFirm_PostsAPaperDispatchThere_AndComesBackToTheFirstFirm()
         {
             Ini.Write("DELTA", "CariAktarmi", "1", DeltaParameters.INI_FILE_PATH);
