@@ -38,13 +38,12 @@ LEFT JOIN SUNSET_URETIM_SIPARISLERI S ON S.ID = I.SIPARIS_ID";
                 var wheres = new List<string>();
 
                 // Only the date is sent. Style 104 reads dd.mm.yyyy as midnight, so the end bound
-                // is midnight at the start of EndDate. Rows later that day fall outside it if
-                // TARIH holds a time.
+                // is midnight at the start of the day after EndDate, and the whole of EndDate is in.
                 if (options.StartDate.HasValue)
                     wheres.Add($"I.TARIH >= CONVERT(datetime, '{options.StartDate.Value.ToString("dd.MM.yyyy")}', 104)");
 
                 if (options.EndDate.HasValue)
-                    wheres.Add($"I.TARIH <= CONVERT(datetime, '{options.EndDate.Value.ToString("dd.MM.yyyy")}', 104)");
+                    wheres.Add($"I.TARIH < CONVERT(datetime, '{options.EndDate.Value.AddDays(1).ToString("dd.MM.yyyy")}', 104)");
 
                 // A NULL or 0 STFICHEREF1 counts as not yet processed. UpdateSTFICHEREF1 only ever
                 // writes values above zero.
