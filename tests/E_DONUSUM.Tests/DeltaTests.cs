@@ -158,6 +158,21 @@ namespace E_DONUSUM.Tests
             Sql("UPDATE SecondWeightLog SET Opsiyon11 = '9' WHERE SevkNo = @p0", today);
             Click(form, "btnYenile");
             Assert.Equal(new[] { yesterday }, Mine(form));
+            Click(form, "btnList", Dialogs.Close);
+            Assert.Equal(new[] { yesterday }, Mine(form));
+        }
+
+        [Fact]
+        public void List_WithAWrongConnection_WarnsAndOpensTheSettings()
+        {
+            Ini.Write("DB", "Password", "yanlis", DeltaParameters.INI_FILE_PATH);
+            FormDeltaDispatchList form = null;
+
+            var seen = Dialogs.Run(() => form = new FormDeltaDispatchList());
+
+            Assert.Equal("Dikkat|Veritabanı ayarlarında hata var", Messages(seen)[0]);
+            Assert.StartsWith("FormDeltaSettings|", seen[1]);
+            Assert.Equal(0, Grid(form).RowCount);
         }
 
         [Fact]
