@@ -64,7 +64,7 @@ namespace E_DONUSUM.Modules.Delta.Data
                 {
                     if (dispatch.CariNo == null) continue;
 
-                    var customer = customers.FirstOrDefault(x => x.ldent == dispatch.CariNo);
+                    var customer = customers.FirstOrDefault(x => x.Ident == dispatch.CariNo);
                     if (customer == null)
                     {
                         customer = _database.Firma.FindByIdent(dispatch.CariNo);

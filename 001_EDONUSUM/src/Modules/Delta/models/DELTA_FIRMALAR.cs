@@ -3,11 +3,11 @@ using System.ComponentModel.DataAnnotations;
 namespace E_DONUSUM.Modules.Delta.models
 {
     /// <summary>
-    /// Every field except ldent carries a length cap for annotation-based checks.
+    /// Every field except Ident carries a length cap for annotation-based checks.
     /// </summary>
     public class DELTA_FIRMALAR
     {
-        public string ldent { get; set; }
+        public string Ident { get; set; }
         [MaxLength(30)]
         public string Name { get; set; }
         [MaxLength(201)]
