@@ -289,7 +289,7 @@ namespace E_DONUSUM.Tests
             Assert.Equal(new[] { "Dikkat|1 Adet irsaliye Logo'ya Ticari Firmasına işlensin mi?", "Bilgi|1 adet irsaliye Logo'ya işlendi" }, Messages(seen));
             Assert.Null(Opsiyon(sevkNo, 12));
             var fiche = Fiche(2, Opsiyon(sevkNo, 11));
-            Assert.Equal(new object[] { "2" + p + "001", (short)0, card.LOGICALREF, 19.0 * 1000 }, new object[] { fiche.FICHENO, fiche.EDESPATCH, fiche.CLIENTREF, fiche.STLINES.Single().AMOUNT });
+            Assert.Equal(new object[] { "2" + p + "001", (short)0, card.LOGICALREF, 19000.0 }, new object[] { fiche.FICHENO, fiche.EDESPATCH, fiche.CLIENTREF, fiche.STLINES.Single().AMOUNT });
             Assert.Equal(1, Program.FirmContext.FirmNumber);
             Assert.Equal(1, LogoDbSettings.FirmNumber);
         }
