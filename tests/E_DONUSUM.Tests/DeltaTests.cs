@@ -102,11 +102,11 @@ namespace E_DONUSUM.Tests
         static List<string> Click(Form form, string button, params Action<Form>[] answers) =>
             Dialogs.Run(() => Ui.Field<BarItem>(form, button).PerformClick(), answers);
 
-        static Action<Form> Filter(DateTime start, bool hidePosted) => f =>
+        static Action<Form> Filter(DateTime start, bool hideDispatched, bool hidePaper) => f =>
         {
             Ui.Field<DateEdit>(f, "deStartDate").EditValue = start;
-            Ui.Field<CheckEdit>(f, "ceIslenenleriGosterme").Checked = hidePosted;
-            Ui.Field<CheckEdit>(f, "cbIslenenCariGosterme").Checked = hidePosted;
+            Ui.Field<CheckEdit>(f, "ceIslenenleriGosterme").Checked = hideDispatched;
+            Ui.Field<CheckEdit>(f, "cbIslenenCariGosterme").Checked = hidePaper;
             Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
         };
 
@@ -147,19 +147,19 @@ namespace E_DONUSUM.Tests
             });
 
             Assert.StartsWith("FormDeltaDispatchList|", Assert.Single(seen));
-            Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), false));
+            Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), false, false));
             Assert.Equal(new[] { today, dispatched, paper, yesterday }, Mine(form));
             var dgv = Ui.Field<DataGridView>(Ui.Field<GridControl>(form, "gridControl1"), "Grid");
             Assert.Equal(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == today)].DefaultCellStyle.ForeColor);
             Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == paper)].DefaultCellStyle.ForeColor);
 
-            Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), true));
-            Assert.Equal(new[] { today, yesterday }, Mine(form));
-            Sql("UPDATE SecondWeightLog SET Opsiyon11 = '9' WHERE SevkNo = @p0", today);
+            Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), true, false));
+            Assert.Equal(new[] { today, paper, yesterday }, Mine(form));
+            Sql("UPDATE SecondWeightLog SET Opsiyon12 = '9' WHERE SevkNo = @p0", today);
             Click(form, "btnYenile");
-            Assert.Equal(new[] { yesterday }, Mine(form));
+            Assert.Equal(new[] { paper, yesterday }, Mine(form));
             Click(form, "btnList", Dialogs.Close);
-            Assert.Equal(new[] { yesterday }, Mine(form));
+            Assert.Equal(new[] { paper, yesterday }, Mine(form));
         }
 
         [Fact]
