@@ -81,15 +81,30 @@ namespace E_DONUSUM.Tests
             return context;
         }
 
-        /// <summary>A number template in the firm whose last number is used by a fiche; set as the firm's template of the given kind.</summary>
-        L_LDOCNUM Template(int firm, string kind, string last = null)
+        /// <summary>
+        /// A number template of the firm, set in its fiche_numbers file as the given kind. Its last
+        /// number (this test's prefix + "001") is used by a fiche unless told otherwise.
+        /// </summary>
+        L_LDOCNUM Template(int firm, string kind, bool lastUsed = true)
         {
-            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, LASTASGND = last ?? p + "001", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
-            template.FIRSTNUM = new Logo.Core.Text.TextHelper().IncrementText(template.LASTASGND);
+            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, FIRSTNUM = p + "001", LASTASGND = p + "001", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
             Program.LogoContext.LDOCNUM.Ekle(template);
-            File.WriteAllText(Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{firm}_1.txt"), $"[FICHE]\n{kind}={template.LOGICALREF}\n");
+            if (lastUsed)
+                Fiche(firm, p + "001");
+            string path = Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{firm}_1.txt");
+            var lines = File.Exists(path) ? File.ReadAllLines(path).Where(x => !x.StartsWith(kind + "=")).ToList() : new List<string> { "[FICHE]" };
+            File.WriteAllLines(path, lines.Concat(new[] { $"{kind}={template.LOGICALREF}" }));
             return template;
         }
+
+        static LG_FFF_PP_STFICHE Fiche(int firm, string number)
+        {
+            var fiche = new LG_FFF_PP_STFICHE { FICHENO = number, TRCODE = STFICHE_TRCODE.Toptan_Satis_Irsaliyesi, DATE_ = DateTime.Today, SHIPDATE = DateTime.Today, DOCDATE = DateTime.Today, GUID = Guid.NewGuid().ToString() };
+            Program.LogoContext.GetFirmContext(firm).GetPeriodContext(1).STFICHE.Ekle(fiche);
+            return fiche;
+        }
+
+        int? Ref(int i, int which) => Sql($"SELECT STFICHEREF{which} FROM SUNSET_IRSALIYELER WHERE ID = @p0", n + i) as int?;
 
         static GridView Grid(Form form) => Ui.Field<GridView>(form, "gridView1");
 
@@ -151,6 +166,203 @@ namespace E_DONUSUM.Tests
             Sql("UPDATE SUNSET_IRSALIYELER SET STFICHEREF2 = NULL WHERE IRSALIYE_NO = @p0", today);
             Click(form, "btnYenile");
             Assert.Equal(new[] { today, yesterday }, Rows(form).Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p)).OrderBy(x => x));
+        }
+
+        [Fact]
+        public void Transfer_PostsTheSelectedNoteAsAnEDispatch_AndMarksIt()
+        {
+            Logo(1);
+            var template = Template(1, "EIrsaliye");
+            Ini.Write("SUNSET", "IrsaliyeAmber", "2", SunsetParameters.INI_FILE_PATH);
+            var form = Open(Note(1), Note(2));
+            Grid(form).UnselectRow(Rows(form).FindIndex(x => x.IRSALIYE_NO == p + "-2"));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("1 adet irsaliye Logo'ya işlensin mi?", seen[0]);
+            Assert.Contains("1 adet irsaliye Logo'ya işlendi", seen[1]);
+            Assert.Null(Ref(2, 1));
+            var fiche = Program.PeriodServiceContext.Dispatch.StokFisiBul(Ref(1, 1).Value, true, true, true, true, true, true, true);
+            Assert.Equal(p + "002", fiche.FICHENO);
+            Assert.Equal(p + "002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
+            Assert.Equal(("120." + p, (short)1, "TAS01", (short)2), (fiche.CLCARD.CODE, fiche.EDESPATCH, fiche.SHPAGNCOD, fiche.SOURCEINDEX));
+            var line = Assert.Single(fiche.STLINES);
+            Assert.Equal((8.5, "B" + p, "M3"), (line.AMOUNT, line.ITEMS.CODE, line.UNITSETL.CODE));
+            Assert.Equal(("Ali Veli", "Kaya", "06 ABC 123", "12345678950"), (fiche.EINVOICEDET.DRIVERNAME1, fiche.EINVOICEDET.DRIVERSURNAME1, fiche.EINVOICEDET.PLATENUM1, fiche.EINVOICEDET.DRIVERTCKNO1));
+            Assert.Equal((n.ToString(), "Şantiye " + p, "06790", "ANKARA"), (fiche.SHIPINFO.CODE, fiche.SHIPINFO.TITLE, fiche.SHIPINFO.POSTCODE, fiche.SHIPINFO.CITY));
+            Assert.Contains($"<VKN>1234567890</VKN><IRSALIYENO>{p}002</IRSALIYENO>", System.Text.Encoding.UTF8.GetString(fiche.DetayliBilgi.LDATA));
+        }
+
+        [Fact]
+        public void Transfer_IsRefused_WithoutSelectionModeTemplate_OrWithANumberGap()
+        {
+            Logo(1);
+            var form = Open(Note(1));
+            Assert.Contains("E-Irsaliye ya da Cari işlenmesine işaret ediniz", Assert.Single(Click(form, "btnTransferToLogo")));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=0\n");
+            var seen = Click(form, "btnTransferToLogo");
+            Assert.Contains("E-İrsaliye numara şablonu bulunamadı", seen[0]);
+            Assert.StartsWith("SettingsForm|", seen[1]);
+
+            Template(1, "EIrsaliye", lastUsed: false);
+            Assert.Contains($"('{p}001') ile bir kayıt bulunamadı", Assert.Single(Click(form, "btnTransferToLogo")));
+
+            Grid(form).ClearSelection();
+            Assert.Contains("İrsaliye seçmelisiniz", Assert.Single(Click(form, "btnTransferToLogo")));
+            Assert.Null(Ref(1, 1));
+        }
+
+        [Fact]
+        public void Transfer_ListsTheNotesItCannotPost_AndAsksForThePartialCount()
+        {
+            Logo(1);
+            Template(1, "EIrsaliye");
+            Sql("INSERT INTO SUNSET_FIRMALAR (ID, CARINO, ADI) VALUES (@p0, @p1, 'Logo''da yok')", n + 1, p + "X");
+            var form = Open(Note(1), Note(2, ref1: 5), Note(3, customer: p + "X"));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Close, Dialogs.No);
+
+            Assert.StartsWith("InfoForm|", seen[0]);
+            Assert.Contains($"{p}-2 numaralı irsaliye zaten Logo'ya işlenmiş. Logo Referansı: 5", seen[0]);
+            Assert.Contains($"'{p}X' numaralı cari için Logo'da eşleşme bulunamadı. İrsaliye No: {p}-3", seen[0]);
+            Assert.Contains("1/3 adet irsaliye Logo'ya işlenebilir?", seen[1]);
+            Assert.Equal(2, seen.Count);
+            Assert.Null(Ref(1, 1));
+        }
+
+        [Fact]
+        public void TransferToSecondFirm_PostsThere_AndComesBackToTheFirstFirm()
+        {
+            Logo(2);
+            Template(2, "ToptanSatisIrsaliyesi");
+            Ini.Write("SUNSET", "CariAktarmi", "1", SunsetParameters.INI_FILE_PATH);
+            Ini.Write("SUNSET", "CariAmber", "3", SunsetParameters.INI_FILE_PATH);
+            var form = Open(Note(1));
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("1 adet irsaliye Logo'ya işlendi", seen[1]);
+            Assert.Null(Ref(1, 1));
+            var fiche = Program.LogoContext.GetFirmContext(2).GetPeriodContext(1).STFICHE.ReferansIleBul(Ref(1, 2).Value);
+            Assert.Equal((p + "002", (short)3), (fiche.FICHENO, fiche.SOURCEINDEX));
+            Assert.Equal((1, 1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber, (int)Program.CAPIFIRM.NR));
+        }
+
+        [Fact]
+        public void TransferToBothFirms_PostsEach_AndComesBack()
+        {
+            Logo(1);
+            Logo(2);
+            Template(1, "EIrsaliye");
+            Template(2, "ToptanSatisIrsaliyesi");
+            Ini.Write("SUNSET", "CariAktarmi", "1", SunsetParameters.INI_FILE_PATH);
+            var form = Open(Note(1));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(4, seen.Count);
+            Assert.Equal(p + "002", Program.PeriodContext.STFICHE.ReferansIleBul(Ref(1, 1).Value).FICHENO);
+            Assert.Equal(p + "002", Program.LogoContext.GetFirmContext(2).GetPeriodContext(1).STFICHE.ReferansIleBul(Ref(1, 2).Value).FICHENO);
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+        }
+
+        [Fact]
+        public void LogoFisNo_ShowsEachPostedNotesFicheNumber_OrSilinmis()
+        {
+            var first = Fiche(1, p + "A");
+            var second = Fiche(2, p + "B");
+            string posted = Note(1, ref1: first.LOGICALREF, ref2: second.LOGICALREF), deleted = Note(2, ref1: 99999999, ref2: 99999999), unposted = Note(3);
+            var form = Open(posted, deleted, unposted);
+
+            string shown = Assert.Single(Click(form, "btnLogoFisNoGoster"));
+            string shownCari = Assert.Single(Click(form, "btnLogoFisNoGosterCari"));
+
+            Assert.Contains($"İrsaliye No: {posted} → Logo Fiş No: {p}A", shown);
+            Assert.Contains($"İrsaliye No: {deleted} → Logo Fiş No: Silinmiş", shown);
+            Assert.DoesNotContain(unposted, shown);
+            Assert.Contains($"İrsaliye No: {posted} → Logo Fiş No: {p}B", shownCari);
+            Assert.Contains($"İrsaliye No: {deleted} → Logo Fiş No: Silinmiş", shownCari);
+            form = Open(unposted);
+            Assert.Contains("Logo'ya işlenen bir kayıt bulunmuyor", Assert.Single(Click(form, "btnLogoFisNoGoster")));
+        }
+
+        [Fact]
+        public void Print_ShowsAPostedNoteAsTheEDispatchPage_AndRefusesAnUnpostedOne()
+        {
+            Logo(1);
+            Template(1, "EIrsaliye");
+            string posted = Note(1), unposted = Note(2);
+            var form = Open(posted);
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+            Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            var seen = Click(form, "btnPrint");
+
+            Assert.StartsWith("FormViewXslt|", Assert.Single(seen));
+            string html = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "index.html"));
+            Assert.Contains(p + "002", html);
+            Assert.Contains("Şantiye " + p, html);
+            Assert.Equal(2, html.Split(new[] { "data:image/png;base64," }, StringSplitOptions.None).Length - 1);
+            Assert.Contains("<th>Beton Kodu</th>", html);
+            Assert.Contains("<td>C30 BETON</td>", html);
+            form = Open(unposted);
+            Assert.Contains("İşlenmeyen irsaliyeler yazdırılamaz", Assert.Single(Click(form, "btnPrint")));
+        }
+
+        [Fact]
+        public void WrongConnection_OpensTheSettings_WhichTestAndSaveTheConnection()
+        {
+            Ini.Write("DB", "Password", "yanlis", SunsetParameters.INI_FILE_PATH);
+
+            var seen = Dialogs.Run(() => new FormSunsetDispatchList(), Dialogs.Ok, f =>
+            {
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                Ui.Field<TextEdit>(f, "tePassword").Text = "sa";
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            });
+
+            Assert.Contains("Veritabanı ayarlarında hata var", seen[0]);
+            Assert.StartsWith("FormSunsetSettings|", seen[1]);
+            Assert.StartsWith("MessageBox|Hata|", seen[2].Replace("MessageBoxForm", "MessageBox"));
+            Assert.Contains("Veritabanı bilgileri kaydedildi", seen[3]);
+            Assert.Equal(("sa", "SUNSET"), (Ini.Read("DB", "Password", "", SunsetParameters.INI_FILE_PATH), Ini.Read("DB", "InitialCatalog", "", SunsetParameters.INI_FILE_PATH)));
+        }
+
+        [Fact]
+        public void Parameters_AreSavedToSunsetIni_AndReadBackByTheNextOpen()
+        {
+            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=" + n + "\n");
+            var form = Open();
+
+            var seen = Click(form, "btnParametreler", f =>
+            {
+                Ui.Field<TextEdit>(f, "teTasiyiciKodu").Text = "T" + p;
+                Ui.Field<ImageComboBoxEdit>(f, "cbCariEslestirmeLogo").SelectedIndex = 0;
+                Ui.Field<CheckEdit>(f, "cbVeritabaniButonunuGizle").Checked = true;
+                Ui.Field<CheckEdit>(f, "cboxCariAktarma").Checked = true;
+                Ui.Field<TextEdit>(f, "teCariAmber").Text = "4";
+                var firms = Ui.Field<ComboBoxEdit>(f, "cbFirm");
+                firms.SelectedItem = firms.Properties.Items.Cast<L_CAPIFIRM>().Single(x => x.NR == 2);
+                Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
+                f.Close();
+            });
+
+            Assert.Contains("Parametreler kaydedildi", seen[1]);
+            Assert.Equal(("T" + p, "0", "1", "1", "4"), (SunsetIni("TasiyiciKodu"), SunsetIni("CariHesapEslestirmeAlaniLogo"), SunsetIni("VeritabaniButonGizle"), SunsetIni("CariAktarmi"), SunsetIni("CariAmber")));
+            Assert.Equal((2, 1), (SunsetParameters.FirmNumber, SunsetParameters.PeriodNumber));
+            Assert.Contains("EIrsaliye=" + n, File.ReadAllLines(Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt")));
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+            var again = new FormParameters();
+            Assert.Equal("T" + p, Ui.Field<TextEdit>(again, "teTasiyiciKodu").Text);
+            Assert.Equal(0, Ui.Field<ImageComboBoxEdit>(again, "cbCariEslestirmeLogo").SelectedIndex);
+            Assert.Equal(2, (int)((L_CAPIFIRM)Ui.Field<ComboBoxEdit>(again, "cbFirm").SelectedItem).NR);
+            Assert.Equal(BarItemVisibility.Never, Ui.Field<BarItem>(new FormSunsetDispatchList(), "btnSettings").Visibility);
         }
     }
 }

@@ -895,7 +895,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
 
         /// <summary>
         /// Shows slip numbers for notes posted to the second company (STFICHEREF2). The lookup runs
-        /// in the currently active period, which after a transfer is the opening one.
+        /// in the second company's firm and period from the Sunset parameters.
         /// </summary>
         private void btnLogoFisNoGosterCari_ItemClick(object sender, ItemClickEventArgs e) {
             var rows = gridView1.GetSelectedRows();
@@ -910,7 +910,8 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 FormExtensions.ShowWarning(this, "Seçili irsaliyeler içinde Logo'ya işlenen bir kayıt bulunmuyor", "Dikkat");
                 return;
             }
-            var lines = models.Select(x => $"İrsaliye No: {x.IRSALIYE_NO} → Logo Fiş No: {Program.PeriodContext.STFICHE.ReferansIleBul(x.STFICHEREF2.Value)?.FICHENO ?? "Silinmiş"}")
+            var period = Program.LogoContext.GetFirmContext(Modules.Sunset.Data.SunsetParameters.FirmNumber).GetPeriodContext(Modules.Sunset.Data.SunsetParameters.PeriodNumber);
+            var lines = models.Select(x => $"İrsaliye No: {x.IRSALIYE_NO} → Logo Fiş No: {period.STFICHE.ReferansIleBul(x.STFICHEREF2.Value)?.FICHENO ?? "Silinmiş"}")
                 .ToList();
             var fInfo = new InfoForm();
             fInfo.SetInformation(string.Join(Environment.NewLine, lines));
