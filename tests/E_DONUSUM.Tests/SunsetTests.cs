@@ -91,10 +91,16 @@ namespace E_DONUSUM.Tests
             Program.LogoContext.LDOCNUM.Ekle(template);
             if (lastUsed)
                 Fiche(firm, p + "001");
+            FicheNumber(firm, kind, template.LOGICALREF);
+            return template;
+        }
+
+        /// <summary>Sets one template of the firm's fiche_numbers file and keeps the others.</summary>
+        static void FicheNumber(int firm, string kind, int value)
+        {
             string path = Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{firm}_1.txt");
             var lines = File.Exists(path) ? File.ReadAllLines(path).Where(x => !x.StartsWith(kind + "=")).ToList() : new List<string> { "[FICHE]" };
-            File.WriteAllLines(path, lines.Concat(new[] { $"{kind}={template.LOGICALREF}" }));
-            return template;
+            File.WriteAllLines(path, lines.Concat(new[] { $"{kind}={value}" }));
         }
 
         static LG_FFF_PP_STFICHE Fiche(int firm, string number)
@@ -202,7 +208,7 @@ namespace E_DONUSUM.Tests
             Assert.Contains("E-Irsaliye ya da Cari işlenmesine işaret ediniz", Assert.Single(Click(form, "btnTransferToLogo")));
             Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
 
-            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=0\n");
+            FicheNumber(1, "EIrsaliye", 0);
             var seen = Click(form, "btnTransferToLogo");
             Assert.Contains("E-İrsaliye numara şablonu bulunamadı", seen[0]);
             Assert.StartsWith("SettingsForm|", seen[1]);
@@ -337,7 +343,7 @@ namespace E_DONUSUM.Tests
         [Fact]
         public void Parameters_AreSavedToSunsetIni_AndReadBackByTheNextOpen()
         {
-            File.WriteAllText(Path.Combine(ProgramFixture.Dir, "fiche_numbers_1_1.txt"), "[FICHE]\nEIrsaliye=" + n + "\n");
+            FicheNumber(1, "EIrsaliye", n);
             var form = Open();
 
             var seen = Click(form, "btnParametreler", f =>
