@@ -150,7 +150,8 @@ namespace E_DONUSUM.Tests
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), false, false));
             Assert.Equal(new[] { today, dispatched, paper, yesterday }, Mine(form));
             var dgv = Ui.Field<DataGridView>(Ui.Field<GridControl>(form, "gridControl1"), "Grid");
-            Assert.Equal(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == today)].DefaultCellStyle.ForeColor);
+            Assert.Equal(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == dispatched)].DefaultCellStyle.ForeColor);
+            Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == today)].DefaultCellStyle.ForeColor);
             Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == paper)].DefaultCellStyle.ForeColor);
 
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), true, false));

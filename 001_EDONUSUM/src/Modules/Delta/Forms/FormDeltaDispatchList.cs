@@ -573,7 +573,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
         }
 
         /// <summary>
-        /// Rows whose UserName is filled in are drawn in dark red. HighPriority lets this colour
+        /// Rows posted as e-dispatches (Opsiyon12) are drawn in dark red. HighPriority lets this colour
         /// override the other appearance settings.
         /// </summary>
         private void gridView1_RowStyle(object sender, RowStyleEventArgs e)
@@ -583,7 +583,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             if (dispatch == null)
                 return;
 
-            if (!String.IsNullOrWhiteSpace(dispatch.UserName)) 
+            if (!String.IsNullOrWhiteSpace(dispatch.Opsiyon12)) 
             {
                 e.HighPriority = true;
                 e.Appearance.ForeColor = Color.DarkRed;
