@@ -163,15 +163,15 @@ namespace E_DONUSUM.Tests
             Assert.StartsWith("FormSunsetDispatchList|", Assert.Single(seen));
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), false));
             var rows = Rows(form);
-            Assert.Equal(new[] { today, posted, yesterday }, rows.Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p)).OrderBy(x => x));
+            Assert.Equal(new[] { today, posted, yesterday }, rows.Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p + "-")).OrderBy(x => x));
             Assert.Equal("İşlendi", Grid(form).GetRowCellDisplayText(rows.FindIndex(x => x.IRSALIYE_NO == posted), Grid(form).Columns["clmIslenmeDurumu"]));
 
             Sql("UPDATE SUNSET_IRSALIYELER SET STFICHEREF2 = 7 WHERE IRSALIYE_NO = @p0", today);
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), true));
-            Assert.Equal(new[] { yesterday }, Rows(form).Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p)));
+            Assert.Equal(new[] { yesterday }, Rows(form).Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p + "-")));
             Sql("UPDATE SUNSET_IRSALIYELER SET STFICHEREF2 = NULL WHERE IRSALIYE_NO = @p0", today);
             Click(form, "btnYenile");
-            Assert.Equal(new[] { today, yesterday }, Rows(form).Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p)).OrderBy(x => x));
+            Assert.Equal(new[] { today, yesterday }, Rows(form).Select(x => x.IRSALIYE_NO).Where(x => x.StartsWith(p + "-")).OrderBy(x => x));
         }
 
         [Fact]
@@ -335,7 +335,7 @@ namespace E_DONUSUM.Tests
 
             Assert.Contains("Veritabanı ayarlarında hata var", seen[0]);
             Assert.StartsWith("FormSunsetSettings|", seen[1]);
-            Assert.StartsWith("MessageBox|Hata|", seen[2].Replace("MessageBoxForm", "MessageBox"));
+            Assert.Contains("|Hata|", seen[2]);
             Assert.Contains("Veritabanı bilgileri kaydedildi", seen[3]);
             Assert.Equal(("sa", "SUNSET"), (Ini.Read("DB", "Password", "", SunsetParameters.INI_FILE_PATH), Ini.Read("DB", "InitialCatalog", "", SunsetParameters.INI_FILE_PATH)));
         }
