@@ -62,12 +62,12 @@ namespace E_DONUSUM.Tests
             }
         }
 
-        /// <summary>A weighing of this test's firm (i = 1..9), dated today unless told; returns its SevkNo.</summary>
+        /// <summary>A weighing of this test's firm (i = 1..9), weighed today at 10:00 unless told; returns its SevkNo.</summary>
         long Weighing(int i, string opt11 = null, string opt12 = null, DateTime? date = null, string component = null, string site = null, int? status = 1)
         {
             Sql("INSERT INTO SecondWeightLog (SevkNo, Plate, CDate, Firm, Component, Opsiyon1, Opsiyon2, Opsiyon3, Opsiyon11, Opsiyon12, FirstWeight, SecondWeight, Net, UserName, Status) " +
                 "VALUES (@p0, '06 DLT 06', @p1, @p2, @p3, 'MEHMET,DEMİR,12345678950', 'TAŞIYICI', @p4, @p5, @p6, 14000, 33000, 19000, @p7, @p8)",
-                n + i, date ?? DateTime.Today, "Firma " + p, component ?? "Malzeme " + p, site ?? "A" + p, opt11, opt12, i == 1 ? "KANTAR" : null, status);
+                n + i, date ?? DateTime.Today.AddHours(10), "Firma " + p, component ?? "Malzeme " + p, site ?? "A" + p, opt11, opt12, i == 1 ? "KANTAR" : null, status);
             return n + i;
         }
 

@@ -40,10 +40,10 @@ namespace E_DONUSUM.Modules.Delta.Data
             if (options != null)
             {
                 var where = new List<string>();
-                // The time part is dropped, so each bound is midnight of its day. Style 104 parses
-                // the dd.mm.yyyy text.
+                // The time part is dropped, so the start bound is midnight of StartDate and the end bound
+                // midnight of the day after EndDate. Style 104 parses the dd.mm.yyyy text.
                 if (options.StartDate.HasValue) where.Add("I.CDate >= CONVERT(datetime, '" + options.StartDate.Value.ToString("dd.MM.yyyy") + "', 104)");
-                if (options.EndDate.HasValue) where.Add("I.CDate <= CONVERT(datetime, '" + options.EndDate.Value.ToString("dd.MM.yyyy") + "', 104)");
+                if (options.EndDate.HasValue) where.Add("I.CDate < CONVERT(datetime, '" + options.EndDate.Value.AddDays(1).ToString("dd.MM.yyyy") + "', 104)");
                 // Opsiyon11 and Opsiyon12 hold references set by UpdateOpsiyon11/12. Null or 0
                 // means not yet processed.
                 if (options.IslenenCariGosterme) where.Add("(I.Opsiyon11 IS NULL OR I.Opsiyon11 = 0)");        // 0: Gösterme
