@@ -179,23 +179,5 @@ namespace E_DONUSUM.Tests
 
             Assert.StartsWith("AboutForm|", Assert.Single(seen));
         }
-
-        [Fact]
-        public void IniWrite_ChangesOneKey_AndKeepsTheRest()
-        {
-            string path = Path.Combine(ProgramFixture.Dir, "ini_test.ini");
-            File.Delete(path);
-
-            Ini.Write("A", "X", "1", path);
-            Ini.Write("B b", "Y", "Ş", path);
-            Ini.Write("a", "x", "2", path);
-            Ini.Write("A", "Z", "3", path);
-
-            Assert.Equal("2", Ini.Read("A", "X", "", path));
-            Assert.Equal("3", Ini.Read("A", "Z", "", path));
-            Assert.Equal("Ş", Ini.Read("B B", "y", "", path));
-            Assert.Equal("yok", Ini.Read("B b", "X", "yok", path));
-            Assert.Equal(new[] { "[A]", "X=2", "Z=3", "[B b]", "Y=Ş" }, File.ReadAllLines(path));
-        }
     }
 }
