@@ -12,6 +12,7 @@ using E_DONUSUM.Data;
 using E_DONUSUM.Forms;
 using E_DONUSUM.Models;
 using Logo.Models;
+using Logo.Models.Filter;
 using Xunit;
 
 namespace E_DONUSUM.Tests
@@ -24,9 +25,14 @@ namespace E_DONUSUM.Tests
     {
         private static readonly Random Random = new Random();
 
+        /// <summary>A random day that no invoice has yet.</summary>
         public static DateTime Day()
         {
-            lock (Random) return new DateTime(2030, 1, 1).AddDays(Random.Next(20000));
+            DateTime day;
+            lock (Random)
+                do day = new DateTime(2030, 1, 1).AddDays(Random.Next(20000));
+                while (Program.PeriodContext.INVOICE.FiltreIleBul(new InvoiceFilterModel { StartDate = day, EndDate = day }).Count > 0);
+            return day;
         }
 
         /// <summary>Three random capitals that no invoice number used by the tests starts with yet.</summary>
