@@ -1,6 +1,3 @@
-Imports System.Security.Cryptography
-Imports System.Text
-
 ''' <summary>LisansServisi ile formların paylaştığı servis istemcisi, bayraklar ve License.dat şifresi.</summary>
 Friend Module Genel
 

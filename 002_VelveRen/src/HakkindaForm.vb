@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Xml
-
 ''' <summary>License.dat'taki lisansı gösterir.</summary>
 Friend Class HakkindaForm
 

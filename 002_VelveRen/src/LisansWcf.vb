@@ -1,7 +1,3 @@
-Imports System.Web.Services
-Imports System.Web.Services.Description
-Imports System.Web.Services.Protocols
-
 ''' <summary>Lisans web servisinin (http://ip:port/LisansWcf.svc) SOAP istemcisi.</summary>
 <WebServiceBinding(Name:="BasicHttpBinding_ILisansWcf", Namespace:=LisansWcf.Ns)>
 Friend Class LisansWcf

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>Bayinin verdiği lisans metnini License.dat olarak kaydeder.</summary>
 Friend Class ManuelLisansForm
 

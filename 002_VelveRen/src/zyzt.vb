@@ -1,5 +1,3 @@
-Imports System.Security.Cryptography
-
 ''' <summary>SeriYap'ın kullandığı anahtarlı özet (HMAC) yardımcısı.</summary>
 Friend NotInheritable Class zyzt
 

@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports System.Xml
-Imports Xunit
-
 Public Class LisansServisiTests
     Implements IDisposable
 

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Answers the modal forms and message boxes that a job opens, in order: each step waits until a form
 ''' of its type is the newest visible one. A fresh timer is started before each step, so a step that
