@@ -59,27 +59,9 @@ namespace E_DONUSUM.Tests
             lock (Random) return Random.Next(100000, 999999);
         }
 
-        static void Sql(string sql, params object[] args)
-        {
-            using (var conn = new SqlConnection(BelrevelParameters.ConnectionString))
-            using (var cmd = new SqlCommand(sql, conn))
-            {
-                for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i]);
-                conn.Open();
-                cmd.ExecuteNonQuery();
-            }
-        }
+        static void Sql(string sql, params object[] args) => Db.Run("BELREVEL", sql, args);
 
-        static string Scalar(string sql, params object[] args)
-        {
-            using (var conn = new SqlConnection(BelrevelParameters.ConnectionString))
-            using (var cmd = new SqlCommand(sql, conn))
-            {
-                for (int i = 0; i < args.Length; i++) cmd.Parameters.AddWithValue("@p" + i, args[i]);
-                conn.Open();
-                return cmd.ExecuteScalar()?.ToString();
-            }
-        }
+        static string Scalar(string sql, params object[] args) => Db.Run("BELREVEL", sql, args)?.ToString();
 
         static string Table(DateTime day) => $"END_PR{day.Month}{day.Year}";
 

@@ -31,7 +31,6 @@ namespace E_DONUSUM.Tests
     public class DeltaTests : IDisposable
     {
         static readonly Random Random = new Random();
-        static readonly string DeltaSql = $"Data Source=127.0.0.1,{ProgramFixture.SqlPort};Initial Catalog=DELTA;User ID=sa;Password=sa";
         readonly int n = Random.Next(1000, 200000) * 10;
         readonly string p;
 
@@ -50,17 +49,7 @@ namespace E_DONUSUM.Tests
             Program.LogoBilgileriniAyarla();
         }
 
-        static object Sql(string sql, params object[] args)
-        {
-            using (var connection = new SqlConnection(DeltaSql))
-            using (var command = new SqlCommand(sql, connection))
-            {
-                connection.Open();
-                for (int i = 0; i < args.Length; i++)
-                    command.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
-                return command.ExecuteScalar();
-            }
-        }
+        static object Sql(string sql, params object[] args) => Db.Run("DELTA", sql, args);
 
         /// <summary>A weighing of this test's firm (i = 1..9), weighed today at 10:00 unless told; returns its SevkNo.</summary>
         long Weighing(int i, string opt11 = null, string opt12 = null, DateTime? date = null, string component = null, string site = null, int? status = 1)

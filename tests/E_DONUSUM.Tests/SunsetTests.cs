@@ -28,7 +28,6 @@ namespace E_DONUSUM.Tests
     public class SunsetTests : IDisposable
     {
         static readonly Random Random = new Random();
-        static readonly string SunsetSql = $"Data Source=127.0.0.1,{ProgramFixture.SqlPort};Initial Catalog=SUNSET;User ID=sa;Password=sa";
         readonly int n = Random.Next(1000, 200000) * 10;
         readonly string p;
 
@@ -48,17 +47,7 @@ namespace E_DONUSUM.Tests
             Program.LogoBilgileriniAyarla();
         }
 
-        static object Sql(string sql, params object[] args)
-        {
-            using (var connection = new SqlConnection(SunsetSql))
-            using (var command = new SqlCommand(sql, connection))
-            {
-                connection.Open();
-                for (int i = 0; i < args.Length; i++)
-                    command.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
-                return command.ExecuteScalar();
-            }
-        }
+        static object Sql(string sql, params object[] args) => Db.Run("SUNSET", sql, args);
 
         /// <summary>A note of this test's customer (i = 1..9), at ten o'clock today unless told.</summary>
         string Note(int i, int? ref1 = null, int? ref2 = null, DateTime? date = null, string customer = null)

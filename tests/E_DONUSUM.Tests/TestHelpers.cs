@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -51,6 +52,22 @@ namespace E_DONUSUM.Tests
             string hata = null;
             Dialogs.Run(() => hata = Program.LisansKontrolEt(), Dialogs.Close);
             return hata;
+        }
+    }
+
+    /// <summary>Runs SQL with @p0, @p1, ... on a database of the SQL stand-in; returns the first value.</summary>
+    public static class Db
+    {
+        public static object Run(string database, string sql, params object[] args)
+        {
+            using (var connection = new SqlConnection($"Data Source=127.0.0.1,{ProgramFixture.SqlPort};Initial Catalog={database};User ID=sa;Password=sa"))
+            using (var command = new SqlCommand(sql, connection))
+            {
+                connection.Open();
+                for (int i = 0; i < args.Length; i++)
+                    command.Parameters.AddWithValue("@p" + i, args[i] ?? DBNull.Value);
+                return command.ExecuteScalar();
+            }
         }
     }
 
