@@ -1,4 +1,4 @@
--- Logo ERP tables of database LOGO, with only the columns the Logo library (001_EDONUSUM/Logo) reads or writes.
+-- Stand-in for Microsoft SQL Server: seed of the LOGO database (the Logo ERP tables), with only the columns the Logo library (001_EDONUSUM/Logo) reads or writes.
 -- Firms 001 and 002, each with period 01. L_LDOCNUM.DOCTYP: 1 invoice (DOCIDEN = invoice TRCODE),
 -- 2 dispatch (DOCIDEN = stock fiche TRCODE), 3 e-invoice/e-archive (DOCIDEN 1 e-invoice, 2 e-archive,
 -- 3 e-archive internet), 4 e-dispatch. Sample rows let a person try each job; tests make their own rows.
