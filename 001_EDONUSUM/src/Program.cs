@@ -74,10 +74,15 @@ namespace E_DONUSUM
             }
 
             string sonMesaj = "Lisans doğrulanamadı.";
+            bool guncelleniyor = false;
             LisansServisi.LisansKontrol += (sender, e) =>
             {
                 Logger.Log($"Lisans kontrolü: {e.Islem}. {e.Mesaj}");
                 sonMesaj = e.Mesaj;
+                if (e.Islem == LisansKontrolIslem.GuncellemeYapiliyor)
+                    guncelleniyor = true;
+                else if (guncelleniyor && (e.Islem == LisansKontrolIslem.GuncellemeYapildi || e.Islem == LisansKontrolIslem.GuncellemeYapilmadi))
+                    Application.ExitThread();
             };
             LisansServisi.LisansKayit += (sender, e) =>
             {
@@ -88,7 +93,11 @@ namespace E_DONUSUM
                 }
             };
 
-            return LisansServisi.LisansKontrolEt() ? null : sonMesaj;
+            if (LisansServisi.LisansKontrolEt())
+                return null;
+            if (guncelleniyor)
+                Application.Run(); // güncelleme indirmesi bitene kadar
+            return sonMesaj;
         }
 
         /// <summary>

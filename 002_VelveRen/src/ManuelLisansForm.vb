@@ -6,7 +6,7 @@ Friend Class ManuelLisansForm
     End Sub
 
     Private Sub btnTamam_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTamam.Click
-        File.WriteAllText(LisansServisi.LicenseFilePath(), sifrele(tbLisans.Text), System.Text.Encoding.Default)
+        File.WriteAllText(LisansServisi.LicenseFilePath(), tbLisans.Text, System.Text.Encoding.Default)
         manuallisanslamayapildimi = 1
         Me.Close()
     End Sub

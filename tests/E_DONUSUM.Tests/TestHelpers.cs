@@ -23,6 +23,9 @@ namespace E_DONUSUM.Tests
         /// <summary>The SQL Server stand-in's port: SQL_PORT, else 14333.</summary>
         public static readonly string SqlPort = Environment.GetEnvironmentVariable("SQL_PORT") ?? "14333";
 
+        /// <summary>The licence stand-in's port: LISANS_PORT, else 18733.</summary>
+        public static readonly string LisansPort = Environment.GetEnvironmentVariable("LISANS_PORT") ?? "18733";
+
         public ProgramFixture()
         {
             WriteSettings();
@@ -38,7 +41,7 @@ namespace E_DONUSUM.Tests
             File.WriteAllText(Path.Combine(Dir, "logo.ini"),
                 $"[DB]\nDataSource=127.0.0.1,{SqlPort}\nUserID=sa\nPassword=sa\nInitialCatalog=LOGO\nFirmNumber=1\nPeriodNumber=1\n");
             File.WriteAllText(Path.Combine(Dir, "settings.ini"),
-                "[SOLRETOR]\nLisansAdresi=127.0.0.1:18733\nVarsayilanModul=0\n");
+                $"[SOLRETOR]\nLisansAdresi=127.0.0.1:{LisansPort}\nVarsayilanModul=0\n");
         }
 
         /// <summary>

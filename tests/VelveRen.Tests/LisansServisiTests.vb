@@ -2,7 +2,8 @@ Public Class LisansServisiTests
     Implements IDisposable
 
     Private Const DllKey As String = "DSF34GB546GHASD22BN56GHY64NM90D34FR564GHYAZXWQS3487VFRDCJHT56781243HMyDFRC3"
-    Private Const Sunucu As String = "127.0.0.1:18733"
+    ''' <summary>The licence stand-in: LISANS_PORT, else 18733.</summary>
+    Private Shared ReadOnly Sunucu As String = "127.0.0.1:" & If(Environment.GetEnvironmentVariable("LISANS_PORT"), "18733")
 
     Private ReadOnly _islemler As New List(Of LisansKontrolIslem)
 
@@ -171,15 +172,17 @@ Public Class LisansServisiTests
     End Sub
 
     <Fact>
-    Public Sub ManuelLisanslama_GirilenMetniKaydederVeOkur()
+    Public Sub ManuelLisanslama_GirilenMetniOlduguGibiKaydederDuzLisansiReddeder()
         Dim s = Servis("SERI-3")
+        Dim duzLisans = "<Genel><serino>SERI-3</serino><uptd>0</uptd><KK>1</KK><LSN>Full</LSN><tarih>" &
+            DateTime.Today.ToString("dd.MM.yyyy") & "</tarih><prg>E-Dönüşüm</prg><modul>1</modul><unvan>Firma A.Ş.</unvan></Genel>"
         Using y As New Yanitlayici()
             y.Form(Of ManuelLisansForm)(Sub(f)
                                             f.tbLisans.Text = "iptal edilen metin"
                                             f.btnIptal.PerformClick()
                                         End Sub)
             y.Form(Of ManuelLisansForm)(Sub(f)
-                                            f.tbLisans.Text = "lisans olmayan metin"
+                                            f.tbLisans.Text = duzLisans
                                             f.btnTamam.PerformClick()
                                         End Sub)
             s.ManuelLisanslama()
@@ -188,7 +191,7 @@ Public Class LisansServisiTests
             s.ManuelLisanslama()
             Assert.True(y.Bitti)
         End Using
-        Assert.Equal("lisans olmayan metin", sifrecoz(File.ReadAllText(LisansServisi.LicenseFilePath(), System.Text.Encoding.Default)))
+        Assert.Equal(duzLisans, File.ReadAllText(LisansServisi.LicenseFilePath(), System.Text.Encoding.Default))
         Assert.Equal(LisansKontrolIslem.LisansDosyasiOkunamadi, Assert.Single(_islemler))
     End Sub
 
