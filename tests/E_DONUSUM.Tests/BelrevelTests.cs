@@ -76,7 +76,7 @@ namespace E_DONUSUM.Tests
             int number = Next();
             Sql($"INSERT INTO {Table(day)} (NUMBER, DATE, DAY, MONTH, YEAR, TIME, DELIV_TYPE, RECIPE, RECIPE_NAME, RECIPE_CODE, CUST_NO, CUST_NAME, CUST_SITE, CUST_AREA, " +
                 "CUST_DELIV_ADDR, DRIV_NO, DRIV_NAME, TRUCK_L_T, P_DRIV_PUMP_LICENSE_TAG, GRD, WCR, QUANTITY, DESC7, DESC8) " +
-                "VALUES (@p0, @p1, @p2, @p3, @p4, @p12, 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ANKARA', 'ÇANKAYA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
+                "VALUES (@p0, @p1, @p2, @p3, @p4, @p12, 'POMPALI', @p5, 'C30 BETON', 'C30', @p6, @p7, 'ÇANKAYA', 'ANKARA', @p8, @p9, 'ALİ VELİ KAYA', '06 ABC 123', " +
                 "'06 PMP 1', 'C30/37', '0,50', 8.5, @p10, @p11)",
                 number, day.ToString("dd.MM.yyyy"), day.Day, day.Month, day.Year, recipe ?? _recipe, cust ?? _cust, "MÜŞTERİ " + _p, (object)address ?? DBNull.Value, _driver, desc7, desc8, $"10:{_minute++:00}");
             return number;
@@ -222,8 +222,8 @@ namespace E_DONUSUM.Tests
 
             var second = Program.PeriodServiceContext.Dispatch.StokFisiBul(int.Parse(Scalar($"SELECT DESC8 FROM {Table(Today)} WHERE NUMBER = @p0", fromDela)), false, false, false, false, true, false, false);
             Assert.Equal(_p + "000000002", second.FICHENO);
-            Assert.Equal(new[] { "YENİ " + _p, "YENİ " + _p, "3120000000", "06100", "ANKARA" },
-                new[] { second.SHIPINFO.CODE, second.SHIPINFO.NAME, second.SHIPINFO.TCKNO, second.SHIPINFO.POSTCODE, second.SHIPINFO.TOWN });
+            Assert.Equal(new[] { "YENİ " + _p, "YENİ " + _p, "3120000000", "06100", "ANKARA", "ÇANKAYA" },
+                new[] { second.SHIPINFO.CODE, second.SHIPINFO.NAME, second.SHIPINFO.TCKNO, second.SHIPINFO.POSTCODE, second.SHIPINFO.CITY, second.SHIPINFO.TOWN });
             Assert.Equal(_p + "000000002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
         }
 
@@ -423,7 +423,7 @@ namespace E_DONUSUM.Tests
             Assert.Contains($"'MÜŞTERİ {_p}' carisi için sevk adresi tanımı bulunamadı", seen[2]);
             Assert.Contains(posted + " numaralı irsaliye zaten Logo'ya işlenmiş. Logo Referansı: 1", seen[2]);
             Assert.Contains("Seçilenler arasında işlenebilecek irsaliye bulunmuyor", seen[3]);
-            Assert.Equal("0", Scalar($"SELECT COUNT(*) FROM {Table(Today)} WHERE DESC8 <> '' AND NUMBER IN ({noCard}, {noItem}, {noAddress})"));
+            Assert.Equal("0", Scalar($"SELECT COUNT(*) FROM {Table(Today)} WHERE DESC8 <> '' AND NUMBER IN (@p0, @p1, @p2)", noCard, noItem, noAddress));
         }
 
         [Fact]

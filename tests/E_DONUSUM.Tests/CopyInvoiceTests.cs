@@ -172,7 +172,11 @@ namespace E_DONUSUM.Tests
         {
             Prepare();
             var date = new DateTime(2026, 12, 24, 10, 30, 0);
-            Ui.Field<BarEditItem>(_form, "beiFaturaTarihi").EditValue = date;
+            _form.Show();
+            var picker = (DateTimePicker)Ui.Field<List<Control>>(Ui.Field<BarEditItem>(_form, "beiFaturaTarihi"), "editors").Single();
+            Application.DoEvents();
+            Assert.Equal(125, picker.Width);
+            picker.Value = date;
 
             Click("btnFaturaTarihiniDegistir_ItemClick", Dialogs.Yes);
 

@@ -40,7 +40,7 @@ namespace E_DONUSUM.Tests
             File.WriteAllText(DeltaParameters.INI_FILE_PATH, $"[DB]\nDataSource=127.0.0.1,{ProgramFixture.SqlPort}\nUserID=sa\nPassword=sa\nInitialCatalog=DELTA\nFirmNumber=2\nPeriodNumber=1\n" +
                 "[DELTA]\nFirmaVergiNo=1234567890\nTasiyiciKodu=TAS01\nCariAktarmi=0\n");
             Sql("INSERT INTO Firm (Ident, Name) VALUES (@p0, @p1)", p, "Firma " + p);
-            Sql("INSERT INTO Companent (ldent, Name) VALUES (@p0, @p1)", p, "Malzeme " + p);
+            Sql("INSERT INTO Companent (Ident, Name) VALUES (@p0, @p1)", p, "Malzeme " + p);
         }
 
         public void Dispose()
@@ -60,7 +60,7 @@ namespace E_DONUSUM.Tests
             return n + i;
         }
 
-        /// <summary>The card (E-İş Kodu = the Delta firm's Ident), item (Açıklama 3 = the component's ldent), main unit and ship-to address in a Logo firm.</summary>
+        /// <summary>The card (E-İş Kodu = the Delta firm's Ident), item (Açıklama 3 = the component's Ident), main unit and ship-to address in a Logo firm.</summary>
         LG_FFF_CLCARD Logo(int firm)
         {
             var context = Program.LogoContext.GetFirmContext(firm);
@@ -75,7 +75,7 @@ namespace E_DONUSUM.Tests
         /// <summary>A number template of the firm that has issued no number yet; set as the firm's template of the given kind.</summary>
         L_LDOCNUM Template(int firm, string kind)
         {
-            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, LASTASGND = firm + p + "001", FIRSTNUM = firm + p + "002", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
+            var template = new L_LDOCNUM { FIRMNR = (short)firm, DOCTYP = 2, DOCIDEN = 1, LASTASGND = firm + p + "000", FIRSTNUM = firm + p + "001", EFFSDATE = new DateTime(2020, 1, 1), EFFEDATE = new DateTime(2099, 12, 31) };
             Program.LogoContext.LDOCNUM.Ekle(template);
             File.WriteAllText(Path.Combine(ProgramFixture.Dir, $"fiche_numbers_{firm}_1.txt"), $"[FICHE]\n{kind}={template.LOGICALREF}\n");
             return template;
@@ -139,8 +139,8 @@ namespace E_DONUSUM.Tests
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), false, false));
             Assert.Equal(new[] { today, dispatched, paper, yesterday }, Mine(form));
             var dgv = Ui.Field<DataGridView>(Ui.Field<GridControl>(form, "gridControl1"), "Grid");
-            Assert.Equal(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == dispatched)].DefaultCellStyle.ForeColor);
-            Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == today)].DefaultCellStyle.ForeColor);
+            Assert.Equal(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == today)].DefaultCellStyle.ForeColor);
+            Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == dispatched)].DefaultCellStyle.ForeColor);
             Assert.NotEqual(Color.DarkRed, dgv.Rows[Rows(form).FindIndex(x => x.SevkNo == paper)].DefaultCellStyle.ForeColor);
 
             Click(form, "btnList", Filter(DateTime.Today.AddDays(-1), true, false));
@@ -184,7 +184,11 @@ namespace E_DONUSUM.Tests
             Assert.Equal("M" + p, fiche.STLINES[0].ITEMS.CODE);
             Assert.Equal(new[] { "MEHMET", "DEMİR", "12345678950", "06 DLT 06" }, new[] { fiche.EINVOICEDET.DRIVERNAME1, fiche.EINVOICEDET.DRIVERSURNAME1, fiche.EINVOICEDET.DRIVERTCKNO1, fiche.EINVOICEDET.PLATENUM1 });
             Assert.Contains($"<IRSALIYENO>1{p}001</IRSALIYENO>", Encoding.UTF8.GetString(fiche.DetayliBilgi.LDATA));
-            Assert.Equal("1" + p + "001", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
+
+            long next = Weighing(2);
+            Click(Open(true, next), "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+            Assert.Equal("1" + p + "002", Fiche(1, Opsiyon(next, 12)).FICHENO);
+            Assert.Equal("1" + p + "002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
         }
 
         [Fact]
@@ -234,10 +238,10 @@ namespace E_DONUSUM.Tests
             Assert.StartsWith("SettingsForm|", seen[1]);
 
             var template = Template(1, "EIrsaliye");
-            template.FIRSTNUM = "1" + p + "000";
+            template.FIRSTNUM = "1" + p + "005";
             Program.LogoContext.LDOCNUM.Guncelle(template);
             seen = Click(form, "btnTransferToLogo");
-            Assert.StartsWith($"Hata|Fiş şablonundaki son eklenen irsaliye numarası ('1{p}001') ile bir kayıt bulunamadı.", Messages(seen).Single());
+            Assert.StartsWith($"Hata|Fiş şablonundaki son eklenen irsaliye numarası ('1{p}000') ile bir kayıt bulunamadı.", Messages(seen).Single());
             Assert.Null(Opsiyon(sevkNo, 12));
         }
 
@@ -318,6 +322,8 @@ namespace E_DONUSUM.Tests
             var html = File.ReadAllText(Path.Combine(ProgramFixture.Dir, "index.html"));
             Assert.Contains("1" + p + "001", html);
             Assert.Matches($@"<th>Sevk No</th>\s*<td>{sevkNo}</td>", html);
+            Assert.Matches(@"<th>Şoför</th>\s*<td>MEHMET DEMİR</td>", html);
+            Assert.Matches($@"<th>Sevk Yeri</th>\s*<td>A{p}</td>", html);
 
             Grid(form).ClearSelection();
             Grid(form).SelectRow(Rows(form).FindIndex(x => x.SevkNo == unposted));

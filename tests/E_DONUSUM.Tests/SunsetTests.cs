@@ -167,7 +167,9 @@ namespace E_DONUSUM.Tests
         public void Transfer_PostsTheSelectedNoteAsAnEDispatch_AndMarksIt()
         {
             Logo(1);
-            var template = Template(1, "EIrsaliye");
+            var template = Template(1, "EIrsaliye", lastUsed: false);
+            template.LASTASGND = p + "000";
+            Program.LogoContext.LDOCNUM.Guncelle(template);
             Ini.Write("SUNSET", "IrsaliyeAmber", "2", SunsetParameters.INI_FILE_PATH);
             var form = Open(Note(1), Note(2));
             Grid(form).UnselectRow(Rows(form).FindIndex(x => x.IRSALIYE_NO == p + "-2"));
@@ -179,14 +181,19 @@ namespace E_DONUSUM.Tests
             Assert.Contains("1 adet irsaliye Logo'ya işlendi", seen[1]);
             Assert.Null(Ref(2, 1));
             var fiche = Program.PeriodServiceContext.Dispatch.StokFisiBul(Ref(1, 1).Value, true, true, true, true, true, true, true);
-            Assert.Equal(p + "002", fiche.FICHENO);
-            Assert.Equal(p + "002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
+            Assert.Equal(p + "001", fiche.FICHENO);
             Assert.Equal(("120." + p, (short)1, "TAS01", (short)2), (fiche.CLCARD.CODE, fiche.EDESPATCH, fiche.SHPAGNCOD, fiche.SOURCEINDEX));
             var line = Assert.Single(fiche.STLINES);
             Assert.Equal((8.5, "B" + p, "M3"), (line.AMOUNT, line.ITEMS.CODE, line.UNITSETL.CODE));
             Assert.Equal(("Ali Veli", "Kaya", "06 ABC 123", "12345678950"), (fiche.EINVOICEDET.DRIVERNAME1, fiche.EINVOICEDET.DRIVERSURNAME1, fiche.EINVOICEDET.PLATENUM1, fiche.EINVOICEDET.DRIVERTCKNO1));
             Assert.Equal((n.ToString(), "Şantiye " + p, "06790", "ANKARA"), (fiche.SHIPINFO.CODE, fiche.SHIPINFO.TITLE, fiche.SHIPINFO.POSTCODE, fiche.SHIPINFO.CITY));
-            Assert.Contains($"<VKN>1234567890</VKN><IRSALIYENO>{p}002</IRSALIYENO>", System.Text.Encoding.UTF8.GetString(fiche.DetayliBilgi.LDATA));
+            Assert.Contains($"<VKN>1234567890</VKN><IRSALIYENO>{p}001</IRSALIYENO>", System.Text.Encoding.UTF8.GetString(fiche.DetayliBilgi.LDATA));
+
+            Grid(form).ClearSelection();
+            Grid(form).SelectRow(Rows(form).FindIndex(x => x.IRSALIYE_NO == p + "-2"));
+            Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+            Assert.Equal(p + "002", Program.PeriodContext.STFICHE.ReferansIleBul(Ref(2, 1).Value).FICHENO);
+            Assert.Equal(p + "002", Program.LogoContext.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
         }
 
         [Fact]

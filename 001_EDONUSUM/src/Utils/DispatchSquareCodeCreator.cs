@@ -63,6 +63,7 @@ namespace E_DONUSUM.Utils
                 ("Operatör", operatorName));
         }
 
+        /// <summary>The ship-to place is the weighing's own (Opsiyon3) and the driver the e-dispatch's; shipInfo is not read.</summary>
         public static XElement CreateXml(XNamespace cac, XNamespace cbc, DELTA_IRSALIYELER dispatch, LG_FFF_SHIPINFO shipInfo)
         {
             return CreateXml(cac, cbc,
@@ -70,9 +71,8 @@ namespace E_DONUSUM.Utils
                 ("Malzeme", dispatch.Component),
                 ("Miktar", dispatch.Net),
                 ("Plaka", dispatch.Plate),
-                ("Şoför", dispatch.Surucu),
-                ("Sevk Yeri", shipInfo?.TITLE),
-                ("Sevk Adresi", shipInfo?.ADDR1));
+                ("Şoför", $"{dispatch.Sname} {dispatch.Family}".Trim()),
+                ("Sevk Yeri", dispatch.Opsiyon3));
         }
 
         private static string Create(DateTime date, string ficheNo, string vergiNo, string urun, object miktar, string plaka)

@@ -49,7 +49,7 @@ CREATE TABLE dbo.Firm (
 GO
 
 CREATE TABLE dbo.Companent (
-    [ldent] nvarchar(100) NOT NULL PRIMARY KEY,
+    [Ident] nvarchar(100) NOT NULL PRIMARY KEY,
     [Name] nvarchar(100) NULL,
     [Description] nvarchar(100) NULL
 )
@@ -91,7 +91,7 @@ GO
 INSERT INTO Firm (Ident, Name, Aders, Tel, Fax, Vergi, VergiNo) VALUES
  ('120.001', N'ÖRNEK İNŞAAT A.Ş.', N'ÇANKAYA CAD. NO:5 ANKARA', '03124440001', '06690', N'ÇANKAYA', '3456789012'),
  ('120.002', N'AHMET YILMAZ', N'GAZİ MAH. NO:7 İZMİR', '05320000002', '35040', NULL, '11111111110');
-INSERT INTO Companent (ldent, Name, Description) VALUES ('C30', N'C30 BETON', N'C30/37 HAZIR BETON'), ('NAK', N'NAKLİYE HİZMETİ', N'NAKLİYE');
+INSERT INTO Companent (Ident, Name, Description) VALUES ('C30', N'C30 BETON', N'C30/37 HAZIR BETON'), ('NAK', N'NAKLİYE HİZMETİ', N'NAKLİYE');
 INSERT INTO TagList (TagID, Plate, FirstReader, SecondReader, Firm, Companent, Opt1) VALUES
  ('T001', '06 ABC 123', 'R1', 'R2', N'ÖRNEK İNŞAAT A.Ş.', N'C30 BETON', N'MEHMET,DEMİR,12345678950'),
  ('T002', '35 XYZ 456', 'R1', 'R2', N'AHMET YILMAZ', N'C30 BETON', N'ALİ VELİ,KAYA,23456789012');

@@ -26,9 +26,9 @@ namespace E_DONUSUM.Modules.Delta.Data
             // dots, counting from the right. "A,B,C" gives Sname A, Family B, TC C. "B,C" leaves
             // Sname null.
             var sql = @"
-            SELECT I.* , S.* , J.* , C.ldent ,C.Name 
+            SELECT I.* , S.* , J.* , C.Ident ,C.Name 
             , ISNULL(S.Opt1, I.Opsiyon1) AS Surucu , FirstWeight AS ilkTArti , SecondWeight AS ikinciTarti , Net AS NetTarti , J.Ident AS CariNo 
-	        , ISNULL(I.Component, C.Name ) AS MalzemeAdi , ISNULL(J.Name , I.Firm) AS CariName , C.ldent AS MalzemeKodu ,
+	        , ISNULL(I.Component, C.Name ) AS MalzemeAdi , ISNULL(J.Name , I.Firm) AS CariName , C.Ident AS MalzemeKodu ,
             PARSENAME(REPLACE(Opsiyon1,',','.'),3) as Sname, 
             PARSENAME(REPLACE(Opsiyon1,',','.'),2) as Family,
 	        PARSENAME(REPLACE(Opsiyon1,',','.'),1) as TC

@@ -20,7 +20,7 @@ namespace E_DONUSUM.Modules.Delta.Data
         /// </summary>
         public DELTA_MALZEME FindByIdent(string id)
         {
-            var sql = "SELECT ldent , Name , Description FROM Companent WHERE ldent = @id";
+            var sql = "SELECT Ident AS ldent , Name , Description FROM Companent WHERE Ident = @id";
             return _database.ExecuteList<DELTA_MALZEME>(sql, new SqlParameter("@id", id ?? string.Empty)).FirstOrDefault();
         }
     }

@@ -150,7 +150,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             var deltaMalzemeEslestirmeAlaniDelta = DeltaParameters.MalzemeEslestirmeAlaniDelta;
             var deltaMalzemeEslestirmeAlaniLogo = DeltaParameters.MalzemeEslestirmeAlaniLogo;
 
-            string ficheNumber = ldocnum.LASTASGND;
+            string ficheNumber = ldocnum.FIRSTNUM == textHelper.IncrementText(ldocnum.LASTASGND) ? ldocnum.FIRSTNUM : ldocnum.LASTASGND;
 
             var fiches = new List<LG_FFF_PP_STFICHE>();
             var ficheDispatchs = new Dictionary<LG_FFF_PP_STFICHE, DELTA_IRSALIYELER>();
@@ -573,7 +573,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
         }
 
         /// <summary>
-        /// Rows posted as e-dispatches (Opsiyon12) are drawn in dark red. HighPriority lets this colour
+        /// Rows whose UserName is filled in are drawn in dark red. HighPriority lets this colour
         /// override the other appearance settings.
         /// </summary>
         private void gridView1_RowStyle(object sender, RowStyleEventArgs e)
@@ -583,7 +583,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             if (dispatch == null)
                 return;
 
-            if (!String.IsNullOrWhiteSpace(dispatch.Opsiyon12)) 
+            if (!String.IsNullOrWhiteSpace(dispatch.UserName)) 
             {
                 e.HighPriority = true;
                 e.Appearance.ForeColor = Color.DarkRed;
@@ -776,7 +776,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             var deltaMalzemeEslestirmeAlaniDelta = DeltaParameters.MalzemeEslestirmeAlaniDelta;
             var deltaMalzemeEslestirmeAlaniLogo = DeltaParameters.MalzemeEslestirmeAlaniLogo;
 
-            string ficheNumber = ldocnum.LASTASGND;
+            string ficheNumber = ldocnum.FIRSTNUM == textHelper.IncrementText(ldocnum.LASTASGND) ? ldocnum.FIRSTNUM : ldocnum.LASTASGND;
             var fiches = new List<LG_FFF_PP_STFICHE>();
             var ficheDispatchs = new Dictionary<LG_FFF_PP_STFICHE, DELTA_IRSALIYELER>();
             var errors = new List<string>();

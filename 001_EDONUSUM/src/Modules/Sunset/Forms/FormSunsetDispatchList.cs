@@ -133,7 +133,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             var malzemeEslestirmeAlaniSunset = Modules.Sunset.Data.SunsetParameters.MalzemeEslestirmeAlaniSunset;
             var malzemeEslestirmeAlaniLogo = Modules.Sunset.Data.SunsetParameters.MalzemeEslestirmeAlaniLogo;
             // İrsaliye no için ayarlan fiş no şablonuna göre otomatik numara veriyoruz
-            string ficheno = ldocNumber.LASTASGND;
+            string ficheno = ldocNumber.FIRSTNUM == textHelper.IncrementText(ldocNumber.LASTASGND) ? ldocNumber.FIRSTNUM : ldocNumber.LASTASGND;
             var fiches = new List<LG_FFF_PP_STFICHE>();
             // Maps each prepared slip back to its source note, so the note can be stamped with the
             // slip's reference once that slip is posted.
@@ -635,7 +635,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             var malzemeEslestirmeAlaniSunset = Modules.Sunset.Data.SunsetParameters.MalzemeEslestirmeAlaniSunset;
             var malzemeEslestirmeAlaniLogo = Modules.Sunset.Data.SunsetParameters.MalzemeEslestirmeAlaniLogo;
             // İrsaliye no için ayarlan fiş no şablonuna göre otomatik numara veriyoruz
-            string ficheno = ldocNumber.LASTASGND;
+            string ficheno = ldocNumber.FIRSTNUM == textHelper.IncrementText(ldocNumber.LASTASGND) ? ldocNumber.FIRSTNUM : ldocNumber.LASTASGND;
             var fiches = new List<LG_FFF_PP_STFICHE>();
             var models = new Dictionary<LG_FFF_PP_STFICHE, SUNSET_IRSALIYELER>();
             var unrecords = new List<string>();
