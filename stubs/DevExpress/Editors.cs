@@ -252,15 +252,11 @@ namespace DevExpress.XtraEditors
         }
     }
 
-    public class ImageComboBoxEdit : BaseEdit
+    public class ImageComboBoxEdit : ComboBoxEdit
     {
-        private readonly ComboBox box;
-
         public ImageComboBoxEdit()
         {
-            box = Host(new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList });
-            box.SelectedIndexChanged += (s, e) => SelectedIndexChanged?.Invoke(this, e);
-            Size = new Size(100, box.PreferredHeight);
+            box.DropDownStyle = ComboBoxStyle.DropDownList;
             Properties.Items.Changed += () =>
             {
                 box.Items.Clear();
@@ -268,20 +264,7 @@ namespace DevExpress.XtraEditors
             };
         }
 
-        public RepositoryItemImageComboBox Properties { get; } = new RepositoryItemImageComboBox();
-        public event EventHandler SelectedIndexChanged;
-
-        public int SelectedIndex
-        {
-            get => box.SelectedIndex;
-            set => box.SelectedIndex = value;
-        }
-
-        public object SelectedItem
-        {
-            get => box.SelectedItem;
-            set => box.SelectedItem = value;
-        }
+        public new RepositoryItemImageComboBox Properties { get; } = new RepositoryItemImageComboBox();
 
         public override object EditValue
         {

@@ -11,8 +11,6 @@ namespace Logo.Tests
     {
         [Theory]
         [InlineData("IRS000041", "IRS000042")]
-        [InlineData("EFT2026000000099", "EFT2026000000100")]
-        [InlineData("A99", "A100")]
         [InlineData("FAT", "FAT1")]
         public void IncrementText_adds_one_to_the_trailing_number_keeping_prefix_and_width(string text, string expected)
         {

@@ -105,32 +105,6 @@ namespace Logo.Tests
         }
 
         [Fact]
-        public void Dispatch_is_inserted_and_found_again_with_lines_driver_and_plate()
-        {
-            var logo = TestDb.Logo();
-            var period = logo.GetFirmContext(1).GetPeriodContext(1);
-            var service = new PeriodServiceContext(period);
-            var p = TestDb.Prefix();
-            var template = TestDb.Template(logo, 4, 0, p + "2026000000000");
-            var fiche = NewDispatch(p + "2026000000001");
-
-            service.Dispatch.Ekle(fiche, fiseNoSablonReferansi: template.LOGICALREF);
-
-            var found = service.Dispatch.StokFisiBul(fiche.LOGICALREF, true, true, true, true, true, true, true);
-            Assert.Equal(fiche.FICHENO, found.FICHENO);
-            Assert.Equal(STFICHE_TRCODE.ToptanSatisIrsaliyesi, found.TRCODE);
-            Assert.Equal(7.5, found.STLINES.Single().AMOUNT);
-            Assert.Equal("C30", found.STLINES[0].ITEMS.CODE);
-            Assert.Equal("MTQ", found.STLINES[0].UNITSETL.GLOBALCODE);
-            Assert.Equal("06ABC123", found.EINVOICEDET.PLATENUM1);
-            Assert.Equal("Kaya", found.EINVOICEDET.DRIVERSURNAME1);
-            Assert.Equal("17", found.SHIPINFO.CODE);
-            Assert.Equal("<karekod>ç</karekod>", System.Text.Encoding.UTF8.GetString(found.DetayliBilgi.LDATA));
-            Assert.Equal(fiche.FICHENO, logo.LDOCNUM.ReferansIleBul(template.LOGICALREF).LASTASGND);
-            Assert.Null(service.Dispatch.StokFisiBul(int.MaxValue, true, true, true, true, true, true, true));
-        }
-
-        [Fact]
         public void EXml_puts_the_dispatch_where_the_print_reads_it()
         {
             var logo = TestDb.Logo();

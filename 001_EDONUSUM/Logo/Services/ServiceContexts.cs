@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 using Logo.Models;
-using Logo.Services.EventArgsModels;
 
 namespace Logo.Services
 {
@@ -9,10 +8,7 @@ namespace Logo.Services
     {
         public FirmServiceContext(FirmContext firmContext)
         {
-            FirmContext = firmContext;
         }
-
-        public FirmContext FirmContext { get; }
     }
 
     public class PeriodServiceContext
@@ -36,8 +32,6 @@ namespace Logo.Services
         {
             _period = period;
         }
-
-        public event EventHandler<KayitEklendiEventArgs> Eklendi;
 
         /// <summary>The invoice with the chosen related records, or null when there is no such invoice.</summary>
         public LG_FFF_PP_INVOICE FaturaBul(int invoiceRef, bool clCard, bool stLines, bool stFiche, bool clfLine, bool payTrans, bool eInvoiceDet, bool eArchiveDet)
@@ -109,7 +103,6 @@ namespace Logo.Services
                 if (irsaliyeNumaraSablonu > 0 && fiche != null)
                     ldocnum.SonNumarayiAta(irsaliyeNumaraSablonu.Value, fiche.FICHENO);
             });
-            Eklendi?.Invoke(this, new KayitEklendiEventArgs(_period.INVOICE.Table, invoice.LOGICALREF));
         }
     }
 
@@ -122,8 +115,6 @@ namespace Logo.Services
         {
             _period = period;
         }
-
-        public event EventHandler<KayitEklendiEventArgs> Eklendi;
 
         /// <summary>
         /// Inserts the fiche, its lines, the e-dispatch detail (by STFREF) and the document detail,
@@ -155,7 +146,6 @@ namespace Logo.Services
                 }
                 ldocnum.SonNumarayiAta(fiseNoSablonReferansi, fiche.FICHENO);
             });
-            Eklendi?.Invoke(this, new KayitEklendiEventArgs(_period.STFICHE.Table, fiche.LOGICALREF));
         }
 
         /// <summary>The fiche with the chosen related records, or null when there is no such fiche.</summary>

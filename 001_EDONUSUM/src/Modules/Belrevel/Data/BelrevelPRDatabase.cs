@@ -29,7 +29,7 @@ namespace E_DONUSUM.Modules.Belrevel.Data
                 .ToList();
         }
 
-        public List<PR> FindByDate(BelrevelDispatchListDateOptions dateOptions, bool IslenenleriGosterme, bool IslenenCariGosterme = false)
+        public List<PR> FindByDate(BelrevelDispatchListDateOptions dateOptions, bool IslenenleriGosterme, bool IslenenCariGosterme)
         {
             if (dateOptions == null) throw new ArgumentNullException("dateOptions");
 
