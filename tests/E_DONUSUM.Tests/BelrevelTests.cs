@@ -369,6 +369,45 @@ namespace E_DONUSUM.Tests
             Assert.Contains("EIrsaliye=" + template.LOGICALREF, File.ReadAllLines(Path.Combine(ProgramFixture.Dir, "fiche_numbers_2_1.txt")));
             Assert.Equal(1, (int)Program.CAPIFIRM.NR);
             Assert.Equal(1, LogoDbSettings.FirmNumber);
+            Db.Run("LOGO", "INSERT INTO L_CAPIPERIOD (NR, FIRMNR, BEGDATE, ENDDATE) VALUES (2, 2, '2027-01-01', '2027-12-31')");
+            try
+            {
+                Assert.Equal(1, ((L_CAPIPERIOD)new FormBelrevelParameters().cbPeriod.SelectedItem).NR);
+            }
+            finally
+            {
+                Db.Run("LOGO", "DELETE FROM L_CAPIPERIOD WHERE FIRMNR = 2 AND NR = 2");
+            }
+        }
+
+        [Fact]
+        public void Aktar_AFailingSecondFirmTransfer_IsShown_AndTheFirstFirmIsBack()
+        {
+            LogoCards(1);
+            LogoCards(2);
+            Template(1, "EIrsaliye", _p + "000000001", _p + "000000000");
+            Template(2, "ToptanSatisIrsaliyesi", _p + "000000001", _p + "000000001");
+            BelrevelParameters.CariAktarmi = true;
+            BelrevelParameters.CariAmber = "X";
+            int note = Note(Today);
+            Exception thrown = null;
+
+            var seen = Open(form =>
+            {
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+                Select(form, note);
+                Ui.Handler(form, "btnTransferToLogo_ItemClick");
+                Assert.Equal(1, LogoDbSettings.FirmNumber);
+                Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = false;
+                thrown = Record.Exception(() => Ui.Handler(form, "btnTransferToLogo_ItemClick"));
+            }, Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(4, seen.Count);
+            Assert.Contains("|Hata|", seen[3]);
+            Assert.IsType<FormatException>(thrown.InnerException);
+            Assert.Equal(1, Program.FirmContext.FirmNumber);
+            Assert.Equal(1, LogoDbSettings.FirmNumber);
+            Assert.Equal("", Scalar($"SELECT DESC7 FROM {Table(Today)} WHERE NUMBER = @p0", note));
         }
 
         [Fact]

@@ -51,6 +51,9 @@ namespace E_DONUSUM.Tests
 
             _eFatura = Rows.Invoice(_day, _p + "2026000000005", _card, INVOICE_EINVOICE.EFatura);
             _eFatura.ESTATUS = 1;
+            _eFatura.TRCURR = 1;
+            _eFatura.TRRATE = 40;
+            _eFatura.TRNET = 3;
             _eFatura.EINVOICEDET = new LG_FFF_PP_EINVOICEDET { ESTATUS = EINVOICESTATUS.SENT };
             _eFatura.STLINES = new List<LG_FFF_PP_STLINE> { Line(STLINE_LINETYPE.SERVICE, 100) };
             Rows.Add(_eFatura);
@@ -111,7 +114,28 @@ namespace E_DONUSUM.Tests
             Assert.Equal(0, ECopy.ESTATUS);
             Assert.Equal(EINVOICESTATUS.WAITING, ECopy.EINVOICEDET.ESTATUS);
             Assert.Equal(DateTime.Today.AddDays(30), ECopy.PAYTRANS.Single().DATE_);
+            Assert.Equal((120.0, 3.0), (ECopy.PAYTRANS[0].TOTAL, ECopy.PAYTRANS[0].TRNET));
             Assert.Equal(_p + "000010", Rows.Read(_paper.LOGICALREF).FICHENO);
+        }
+
+        [Fact]
+        public void FaturalariHazirla_WarnsOfAMissingInvoice_BeforeTheCopiesCanBeSaved()
+        {
+            Click("btnFaturalariListele_ItemClick", Rows.Filter(_day));
+            Ui.Field<GridView>(_form, "gvFaturalar").SelectAll();
+            Db.Run("LOGO", "DELETE FROM LG_001_01_INVOICE WHERE LOGICALREF = @p0", _paper.LOGICALREF);
+            bool? saveEnabled = null;
+
+            var seen = Click("btnFaturalariHazirla_ItemClick", Dialogs.Yes, f =>
+            {
+                saveEnabled = Ui.Field<BarItem>(_form, "btnLogoyaAktar").Enabled;
+                f.Close();
+            });
+
+            Assert.EndsWith("1 adet fatura bulunamadı", seen[1]);
+            Assert.False(saveEnabled);
+            Assert.True(Ui.Field<BarItem>(_form, "btnLogoyaAktar").Enabled);
+            Assert.Equal(_eFatura.LOGICALREF, Copies.Single().LOGICALREF);
         }
 
         [Fact]

@@ -197,8 +197,8 @@ namespace E_DONUSUM.Tests
             var card = Logo(1);
             Template(1, "EIrsaliye");
             string longCode = "L" + p.PadRight(24, 'X');
-            long fresh = Weighing(1, site: "B" + p, status: null), tooLong = Weighing(2, site: longCode, status: null);
-            var form = Open(true, fresh, tooLong);
+            long fresh = Weighing(1, site: "B" + p, status: null), tooLong = Weighing(2, site: longCode, status: null), closed = Weighing(3, site: "C" + p, status: null);
+            var form = Open(true, fresh, tooLong, closed);
             var entered = new List<string>();
             Action<Form> address = f =>
             {
@@ -208,16 +208,18 @@ namespace E_DONUSUM.Tests
                 Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
             };
 
-            var seen = Click(form, "btnTransferToLogo", address, address, Dialogs.Ok, Dialogs.Close, Dialogs.Yes, Dialogs.Ok);
+            var seen = Click(form, "btnTransferToLogo", address, address, Dialogs.Ok, Dialogs.Close, Dialogs.Close, Dialogs.Yes, Dialogs.Ok);
 
             Assert.Equal(new[] { $"B{p}|Firma {p}", $"{longCode}|Firma {p}" }, entered);
             Assert.Equal("Hata| Kodu 24 Karakter'den Büyük Olmamalı. ", Messages(seen)[2]);
-            Assert.Contains($"'Firma {p}' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.", seen[3]);
-            Assert.Equal("Dikkat|1/2 adet irsaliye Logo'ya işlenebilir?" + Environment.NewLine + "Devam etmek istiyor musunuz?", Messages(seen)[4]);
+            Assert.StartsWith("FormDeltaAdresSevkiyet|", seen[3]);
+            Assert.Contains($"'Firma {p}' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.", seen[4]);
+            Assert.Equal("Dikkat|2/3 adet irsaliye Logo'ya işlenebilir?" + Environment.NewLine + "Devam etmek istiyor musunuz?", Messages(seen)[5]);
             var created = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(card.LOGICALREF).Where(x => x.CODE != "A" + p).ToList();
             Assert.Equal(new[] { "B" + p, "Yeni Adres " + p, "KASTAMONU", "MERKEZ" }, new[] { created.Single().CODE, created[0].ADDR1, created[0].CITY, created[0].TOWN });
             Assert.Equal(created[0].LOGICALREF, Fiche(1, Opsiyon(fresh, 12)).SHIPINFOREF);
             Assert.Null(Opsiyon(tooLong, 12));
+            Assert.Equal(0, Fiche(1, Opsiyon(closed, 12)).SHIPINFOREF);
         }
 
         [Fact]
@@ -286,6 +288,48 @@ namespace E_DONUSUM.Tests
             Assert.Equal(new object[] { "2" + p + "001", (short)0, card.LOGICALREF, 19000.0 }, new object[] { fiche.FICHENO, fiche.EDESPATCH, fiche.CLIENTREF, fiche.STLINES.Single().AMOUNT });
             Assert.Equal(1, Program.FirmContext.FirmNumber);
             Assert.Equal(1, LogoDbSettings.FirmNumber);
+        }
+
+        [Theory]
+        [InlineData(1, "EIrsaliye", 12)]
+        [InlineData(2, "ToptanSatisIrsaliyesi", 11)]
+        public void Transfer_PostsAWeighingWithoutFirm_WithoutACard(int firm, string kind, int opsiyon)
+        {
+            Ini.Write("DELTA", "CariAktarmi", firm == 2 ? "1" : "0", DeltaParameters.INI_FILE_PATH);
+            Logo(firm);
+            Template(firm, kind);
+            long sevkNo = Weighing(1);
+            Sql("UPDATE SecondWeightLog SET Firm = NULL WHERE SevkNo = @p0", sevkNo);
+            var form = Open(firm == 1, sevkNo);
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal("Bilgi|1 adet irsaliye Logo'ya işlendi", Messages(seen)[1]);
+            var fiche = Fiche(firm, Opsiyon(sevkNo, opsiyon));
+            Assert.Equal((0, 0), (fiche.CLIENTREF, fiche.SHIPINFOREF));
+        }
+
+        [Fact]
+        public void Transfer_AFailingSecondFirmPosting_IsShown_AndTheFirstFirmIsBack()
+        {
+            Ini.Write("DELTA", "CariAktarmi", "1", DeltaParameters.INI_FILE_PATH);
+            Ini.Write("DELTA", "CariAmber", "X", DeltaParameters.INI_FILE_PATH);
+            Logo(1);
+            Logo(2);
+            Template(1, "EIrsaliye");
+            Template(2, "ToptanSatisIrsaliyesi");
+            long sevkNo = Weighing(1);
+            var form = Open(true, sevkNo);
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(3, seen.Count);
+            Assert.StartsWith("Hata|", Messages(seen)[2]);
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = false;
+            Assert.Throws<FormatException>(() => Click(form, "btnTransferToLogo"));
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+            Assert.Null(Opsiyon(sevkNo, 11));
         }
 
         [Fact]
@@ -387,6 +431,15 @@ namespace E_DONUSUM.Tests
             Assert.Contains($"EIrsaliye={n}", File.ReadAllLines(second));
             Assert.Equal(1, Program.FirmContext.FirmNumber);
             Assert.Equal(1, LogoDbSettings.FirmNumber);
+            Db.Run("LOGO", "INSERT INTO L_CAPIPERIOD (NR, FIRMNR, BEGDATE, ENDDATE) VALUES (2, 2, '2027-01-01', '2027-12-31')");
+            try
+            {
+                Assert.Equal(1, ((L_CAPIPERIOD)Ui.Field<ComboBoxEdit>(new FormDeltaParameters(), "cbPeriod").SelectedItem).NR);
+            }
+            finally
+            {
+                Db.Run("LOGO", "DELETE FROM L_CAPIPERIOD WHERE FIRMNR = 2 AND NR = 2");
+            }
         }
     }
 }

@@ -335,6 +335,11 @@ namespace E_DONUSUM.Tests
             Click("btnAyarlar_ItemClick", f => { again = Ui.Field<Settings>(f, "_settings"); f.Close(); });
             Assert.Equal(mine.LOGICALREF, again.FicheNumbers.EFatura);
             Assert.Equal(shown.FicheNumbers.ToptanSatisIrsaliyesi, again.FicheNumbers.ToptanSatisIrsaliyesi);
+
+            Utils.Ini.Write("SOLRETOR", "VarsayilanModul", "9", Path.Combine(ProgramFixture.Dir, "settings.ini"));
+            seen = Click("btnAyarlar_ItemClick", f => { Ui.Handler(f, "btnOk_Click"); f.Close(); });
+            Assert.EndsWith("Ayarlar kaydedildi", seen[1]);
+            Assert.Equal(Modul.Hicbiri, service.VarsayilanModul);
         }
 
         [Fact]

@@ -215,6 +215,14 @@ namespace E_DONUSUM.Tests
             Grid(form).ClearSelection();
             Assert.Contains("İrsaliye seçmelisiniz", Assert.Single(Click(form, "btnTransferToLogo")));
             Assert.Null(Ref(1, 1));
+
+            Template(1, "EIrsaliye");
+            string noCode = Note(2);
+            Sql("UPDATE SUNSET_IRSALIYELER SET BETON_KODU = NULL WHERE ID = @p0", n + 2);
+            form = Open(noCode);
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+            Assert.Contains("|Hata|Malzeme Kodu bulunamadı.", Assert.Single(Click(form, "btnTransferToLogo")));
+            Assert.Null(Ref(2, 1));
         }
 
         [Fact]
@@ -271,6 +279,53 @@ namespace E_DONUSUM.Tests
             Assert.Equal(p + "002", Program.PeriodContext.STFICHE.ReferansIleBul(Ref(1, 1).Value).FICHENO);
             Assert.Equal(p + "002", Program.LogoContext.GetFirmContext(2).GetPeriodContext(1).STFICHE.ReferansIleBul(Ref(1, 2).Value).FICHENO);
             Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+        }
+
+        [Theory]
+        [InlineData(1, "EIrsaliye")]
+        [InlineData(2, "ToptanSatisIrsaliyesi")]
+        public void Transfer_PostsANoteWithoutDriverIdOrFax_AndOneWithoutCustomer(int firm, string kind)
+        {
+            Logo(firm);
+            Template(firm, kind);
+            Ini.Write("SUNSET", "CariAktarmi", firm == 2 ? "1" : "0", SunsetParameters.INI_FILE_PATH);
+            Sql("UPDATE SUNSET_SANTIYELER SET FAX = '' WHERE ID = @p0", n);
+            string noDriver = Note(1), noCustomer = Note(2, customer: "YOK" + p);
+            Sql("UPDATE SUNSET_IRSALIYELER SET SOFOR_ID = NULL WHERE ID = @p0", n + 1);
+            var form = Open(noDriver, noCustomer);
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = firm == 1;
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Contains("2 adet irsaliye Logo'ya işlendi", seen[1]);
+            var dispatches = new Logo.Services.PeriodServiceContext(Program.LogoContext.GetFirmContext(firm).GetPeriodContext(1)).Dispatch;
+            var withCard = dispatches.StokFisiBul(Ref(1, firm).Value, true, true, true, true, true, true, true);
+            Assert.Equal(("", null), (withCard.SHIPINFO.POSTCODE, withCard.EINVOICEDET.DRIVERTCKNO1));
+            var cardless = dispatches.StokFisiBul(Ref(2, firm).Value, false, false, false, false, false, false, false);
+            Assert.Equal((0, 0), (cardless.CLIENTREF, cardless.SHIPINFOREF));
+        }
+
+        [Fact]
+        public void Transfer_AFailingSecondFirmPosting_IsShown_AndTheFirstFirmIsBack()
+        {
+            Logo(1);
+            Logo(2);
+            Template(1, "EIrsaliye");
+            Template(2, "ToptanSatisIrsaliyesi");
+            Ini.Write("SUNSET", "CariAktarmi", "1", SunsetParameters.INI_FILE_PATH);
+            Ini.Write("SUNSET", "CariAmber", "X", SunsetParameters.INI_FILE_PATH);
+            var form = Open(Note(1));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = true;
+
+            var seen = Click(form, "btnTransferToLogo", Dialogs.Yes, Dialogs.Ok);
+
+            Assert.Equal(3, seen.Count);
+            Assert.Contains("|Hata|", seen[2]);
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+            Ui.Field<CheckEdit>(form, "cboxEIrsaliyeAktarım").Checked = false;
+            Assert.Throws<FormatException>(() => Click(form, "btnTransferToLogo"));
+            Assert.Equal((1, 1), (LogoDbSettings.FirmNumber, Program.FirmContext.FirmNumber));
+            Assert.Null(Ref(1, 2));
         }
 
         [Fact]

@@ -33,6 +33,8 @@ namespace E_DONUSUM.Forms
         private static readonly Color ROW_TEXT_COLOR_EDITABLE = Color.DarkGreen;
         private static readonly Color ROW_TEXT_COLOR_EDITABLE_ONLYGUID = Color.DarkBlue;
         private static readonly Color ROW_TEXT_COLOR_NOT_EDITABLE = Color.Purple;
+        /// <summary>The bold font of rows that may not be edited, made once at the first such row.</summary>
+        private Font _boldFont;
 
         private Settings _setting = new Settings();
 
@@ -831,7 +833,7 @@ namespace E_DONUSUM.Forms
                 }
                 else
                 {
-                    e.Appearance.Font = new Font(e.Appearance.Font, FontStyle.Bold);
+                    e.Appearance.Font = _boldFont ?? (_boldFont = new Font(e.Appearance.Font, FontStyle.Bold));
                     e.Appearance.ForeColor = ROW_TEXT_COLOR_NOT_EDITABLE;
                 }
 

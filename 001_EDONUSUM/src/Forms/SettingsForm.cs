@@ -198,9 +198,9 @@ namespace E_DONUSUM.Forms
             settingsService.Write(_settings);
 
             settingsService.FaturaKopyalamaSadeceHizmetSatirlari = ceFaturaKopyalamaSadeceHizmetSatirlari.Checked;
-            // This cast needs a selected item. The combo starts with none when the saved module
-            // matched no enum value.
-            settingsService.VarsayilanModul = (Modul)((ImageComboBoxItem)cbVarsayilanModul.SelectedItem).Value;
+            // The combo starts with none selected when the saved module matched no enum value;
+            // nothing selected is saved as no module.
+            settingsService.VarsayilanModul = (Modul)(((ImageComboBoxItem)cbVarsayilanModul.SelectedItem)?.Value ?? Modul.Hicbiri);
 
             this.ShowInfo("Ayarlar kaydedildi", "Bilgi");
         }

@@ -100,12 +100,14 @@ namespace E_DONUSUM.Forms.CopyInvoice
             // until the next listing.
             gvFaturalar.OptionsSelection.MultiSelect = false;
             btnFaturalariHazirla.Enabled = false;
+            // The copies are prepared before the buttons that change or save them are enabled,
+            // because the preparing loop lets the window take clicks.
+            Init();
             btnFaturaNumarasiDegistir.Enabled =
                 beiFaturaTarihi.Enabled =
                     btnFaturaTarihiniDegistir.Enabled =
                         btnFaturaAciklamasiGir.Enabled =
                             btnLogoyaAktar.Enabled = true;
-            Init();
         }
 
         private void Init()
@@ -203,8 +205,8 @@ namespace E_DONUSUM.Forms.CopyInvoice
                 fatura.GROSSTOTAL = fatura.TOTALDISCOUNTED;
                 fatura.NETTOTAL = fatura.GROSSTOTAL + fatura.TOTALVAT;
                 // TRCURR 0 means no transaction currency, so TRNET equals NETTOTAL; otherwise it
-                // is divided by the rate, e.g. 1180 / 5.9 = 200.
-                fatura.TRNET = fatura.TRCURR == 0 ? fatura.NETTOTAL : fatura.NETTOTAL / fatura.TRRATE;
+                // is divided by the rate, e.g. 1180 / 5.9 = 200, and a zero rate gives 0.
+                fatura.TRNET = fatura.TRCURR == 0 ? fatura.NETTOTAL : (fatura.TRRATE == 0 ? 0 : fatura.NETTOTAL / fatura.TRRATE);
                 fatura.REPORTNET = fatura.REPORTRATE == 0 ? fatura.NETTOTAL : fatura.NETTOTAL / fatura.REPORTRATE;
                 if (fatura.CLFLINE != null)
                 {
@@ -301,7 +303,7 @@ namespace E_DONUSUM.Forms.CopyInvoice
                     payTrans.TRRATE = fatura.TRRATE;
                     // With no rate the payment's transaction total is 0.
                     payTrans.TRNET = payTrans.TRRATE == 0 ? 0 : fatura.TRNET;
-                    payTrans.TOTAL = fatura.TRNET;
+                    payTrans.TOTAL = fatura.NETTOTAL;
                     payTrans.PROCDATE = fatura.DATE_;
                     payTrans.DATE_ = fatura.DATE_;
                     payTrans.PAYMENTTYPE = fatura.CLCARD.PAYPLAN.PAYLINES[0].PAYMENTTYPE;

@@ -511,7 +511,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
 
                     // The global contexts are switched before the wholesale transfer and restored
                     // after it. The catch block restores them again, so the form never stays
-                    // pointed at the other firm after an exception.
+                    // pointed at the other firm after an exception, and shows the error.
                     ProgramBilgileriniAyarla(BelrevelParameters.FirmNumber, BelrevelParameters.PeriodNumber);
                     SaveToLogoDBCari(); // cari aktarım
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
@@ -519,6 +519,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                 catch (Exception ex)
                 {
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                    this.ShowError(ex.Message, "Hata");
                 } 
             }
             else if (cboxEIrsaliyeAktarım.Checked && BelrevelParameters.CariAktarmi == false) // sadece eirsa işaretliyse 
@@ -527,11 +528,17 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
             }
             else if (!cboxEIrsaliyeAktarım.Checked && BelrevelParameters.CariAktarmi == true) // sadece cari aktarım işaretliyse
             {
-                // This branch switches and restores the contexts without a catch, so an exception
-                // here leaves the parameter firm and period active.
+                // The contexts are restored in finally, so an exception here does not leave the
+                // parameter firm and period active.
                 ProgramBilgileriniAyarla(BelrevelParameters.FirmNumber, BelrevelParameters.PeriodNumber);
-                SaveToLogoDBCari(); // cari aktarım
-                ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                try
+                {
+                    SaveToLogoDBCari(); // cari aktarım
+                }
+                finally
+                {
+                    ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                }
             }
             else
             {
@@ -1014,7 +1021,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
             var periodList = Program.LogoContext.CAPIPERIOD.Listele();
 
             Program.CAPIFIRM = firmList.First(x => x.NR == LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = periodList.First(x => x.NR == LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = periodList.First(x => x.FIRMNR == LogoDbSettings.FirmNumber && x.NR == LogoDbSettings.PeriodNumber);
 
             // The period context is derived from the firm context and the service contexts from
             // both, so they are rebuilt in this order.

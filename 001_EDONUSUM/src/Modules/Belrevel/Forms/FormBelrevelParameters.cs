@@ -78,8 +78,10 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
             teCariAmber.Text = BelrevelParameters.CariAmber;
 
             // Firms must load first: LoadPeriods reads the selected firm and returns early with an
-            // empty list when there is none.
+            // empty list when there is none. Selecting the firm already loaded its periods and
+            // cleared the saved period, so the saved period is set again for this load.
             LoadFirms();
+            _periodNo = BelrevelParameters.PeriodNumber;
             LoadPeriods();
         }
 
@@ -170,7 +172,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
             var periods = Program.LogoContext.CAPIPERIOD.Listele();
 
             Program.CAPIFIRM = firms.First(x => x.NR == LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = periods.First(x => x.NR == LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = periods.First(x => x.FIRMNR == LogoDbSettings.FirmNumber && x.NR == LogoDbSettings.PeriodNumber);
 
             // The period context is built from the firm context, so the firm has to be set first.
             Program.FirmContext = Program.LogoContext.GetFirmContext((int)Program.CAPIFIRM.NR);

@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Linq;
 using E_DONUSUM.Modules.Delta.models;
 
@@ -14,12 +15,12 @@ namespace E_DONUSUM.Modules.Delta.Data
         }
 
         /// <summary>
-        /// Net goes into a quoted literal using the current culture's number format. Returns the
-        /// first matching log row, or null.
+        /// Net goes into a quoted literal with a point as the decimal separator, whatever the
+        /// machine's culture. Returns the first matching log row, or null.
         /// </summary>
         public DELTA_NET_TARTI NetIleBul(float net)
         {
-            var sql = string.Format("SELECT * FROM SecondWeightLog WHERE Net = '{0}'" , net);
+            var sql = string.Format(CultureInfo.InvariantCulture, "SELECT * FROM SecondWeightLog WHERE Net = '{0}'" , net);
             return _datebase.ExecuteList<DELTA_NET_TARTI>(sql).FirstOrDefault();
         }
     }

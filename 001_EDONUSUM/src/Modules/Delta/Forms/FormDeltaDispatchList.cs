@@ -309,13 +309,14 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     continue;
                 }
 
-                var shipInfoList = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clcard.LOGICALREF);
+                var shipInfoList = clcard != null ? Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clcard.LOGICALREF) : new List<LG_FFF_SHIPINFO>();
                 var shipInfo = shipInfoList.FirstOrDefault(x => x.CODE.Trim() == dispatch.Opsiyon3?.Trim());
 
-                var firmInfo = new DeltaDatebase().Firma.FindByIdent(dispatch.CariNo);
+                var firmInfo = dispatch.CariNo != null ? new DeltaDatebase().Firma.FindByIdent(dispatch.CariNo) : null;
                 // A ship-to address is created only when none of the customer's Logo addresses has
                 // a CODE equal to the trimmed Opsiyon3, and the Delta lookup also returns nothing.
-                // The user fills in the details in a dialog.
+                // The user fills in the details in a dialog; closing it without saving leaves the
+                // row without an address.
                 if (shipInfo == null && dispatch.CariNo != null && dispatch.Opsiyon3 != null)
                 {
                     var shipinforesult = new DeltaDatebase().Irsaliye.FindByFirmaAdVeAdres(dispatch.Status, dispatch.Opsiyon3);
@@ -324,33 +325,34 @@ namespace E_DONUSUM.Modules.Delta.Forms
                         var frmAdres = new FormDeltaAdresSevkiyet();
                         frmAdres.teKodu.Text = dispatch.Opsiyon3;
                         frmAdres.teUnvan.Text = dispatch.Firm;
-                        frmAdres.ShowDialog();
-
-                        shipInfo = new LG_FFF_SHIPINFO();
-                        shipInfo.CLIENTREF = clcard.LOGICALREF;
-                        shipInfo.CODE = frmAdres.teKodu.Text;
-                        shipInfo.NAME = frmAdres.teUnvan.Text;
-                        shipInfo.ADDR1 = frmAdres.teAdres.Text;
-                        shipInfo.TITLE = frmAdres.teAciklamsi.Text;
-                        shipInfo.COUNTRYCODE = "TR";
-                        shipInfo.COUNTRY = "TÜRKİYE";
-                        shipInfo.CITY = "KASTAMONU";
-                        shipInfo.TOWN = frmAdres.tellce.Text;
-                        shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
-                        shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
-
-                        // The code is checked after the dialog closes. A code longer than 24
-                        // characters skips this row without adding the address, and the user sees
-                        // an error box as well as the list entry.
-                        if (frmAdres.teKodu.Text?.Length > 24)
+                        if (frmAdres.ShowDialog() == DialogResult.OK)
                         {
-                            this.ShowError(" Kodu 24 Karakter'den Büyük Olmamalı. ", "Hata");
-                            errors.Add("'" + dispatch.Firm + "' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.");
-                            continue;
+                            shipInfo = new LG_FFF_SHIPINFO();
+                            shipInfo.CLIENTREF = clcard.LOGICALREF;
+                            shipInfo.CODE = frmAdres.teKodu.Text;
+                            shipInfo.NAME = frmAdres.teUnvan.Text;
+                            shipInfo.ADDR1 = frmAdres.teAdres.Text;
+                            shipInfo.TITLE = frmAdres.teAciklamsi.Text;
+                            shipInfo.COUNTRYCODE = "TR";
+                            shipInfo.COUNTRY = "TÜRKİYE";
+                            shipInfo.CITY = "KASTAMONU";
+                            shipInfo.TOWN = frmAdres.tellce.Text;
+                            shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
+                            shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
+
+                            // The code is checked after the dialog closes. A code longer than 24
+                            // characters skips this row without adding the address, and the user sees
+                            // an error box as well as the list entry.
+                            if (frmAdres.teKodu.Text?.Length > 24)
+                            {
+                                this.ShowError(" Kodu 24 Karakter'den Büyük Olmamalı. ", "Hata");
+                                errors.Add("'" + dispatch.Firm + "' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.");
+                                continue;
+                            }
+                            // The address is written to Logo right away, before the user confirms the
+                            // batch. It stays in Logo even if the batch is cancelled later.
+                            Program.FirmContext.SHIPINFO.Ekle(shipInfo);
                         }
-                        // The address is written to Logo right away, before the user confirms the
-                        // batch. It stays in Logo even if the batch is cancelled later.
-                        Program.FirmContext.SHIPINFO.Ekle(shipInfo);
                     }
                 }
 
@@ -496,8 +498,8 @@ namespace E_DONUSUM.Modules.Delta.Forms
                 Program.Logger.Log($"[{fiche.LOGICALREF}] {fiche.FICHENO} numaralı irsaliye Logo'ya işlendi. İrsaliye No: {dispatch.SevkNo}");
 
                 // The Logo reference is written back to the Delta record so the row is treated as
-                // posted on the next run. If that write fails, it is retried with FICHENO parsed
-                // as an integer. The in-memory value stays LOGICALREF either way.
+                // posted on the next run. If that write fails, it is tried once more with the same
+                // reference, and a second failure stops the run with its error.
                 try
                 {
                     dispatch.Opsiyon12 = fiche.LOGICALREF.ToString();
@@ -506,7 +508,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                 catch
                 {
                     dispatch.Opsiyon12 = fiche.LOGICALREF.ToString();
-                    database.Irsaliye.UpdateOpsiyon12(dispatch.SevkNo, int.Parse(fiche.FICHENO));
+                    database.Irsaliye.UpdateOpsiyon12(dispatch.SevkNo, fiche.LOGICALREF);
                 }
             }
 
@@ -539,7 +541,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             if(cboxEIrsaliyeAktarım.Checked && DeltaParameters.CariAktarmi)
             {
                 // If either posting throws, the catch puts the context back to the original firm
-                // and period. The exception is not shown again.
+                // and period and shows the error.
                 try
                 {
                     SaveToLogoDB();
@@ -549,9 +551,10 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     SaveToLogoDBCari();
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                    this.ShowError(ex.Message, "Hata");
                 }
             }
             else if(cboxEIrsaliyeAktarım.Checked && !DeltaParameters.CariAktarmi)
@@ -560,11 +563,17 @@ namespace E_DONUSUM.Modules.Delta.Forms
             }
             else if(!cboxEIrsaliyeAktarım.Checked && DeltaParameters.CariAktarmi)
             {
-                // Here there is no try block, so an exception would leave the program switched to
+                // The finally block switches back, so an exception does not leave the program on
                 // the Delta firm and period.
                 ProgramBilgileriniAyarla(DeltaParameters.FirmNumber, DeltaParameters.PeriodNumber);
-                SaveToLogoDBCari();
-                ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                try
+                {
+                    SaveToLogoDBCari();
+                }
+                finally
+                {
+                    ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                }
             }
             else
             {
@@ -922,10 +931,10 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     continue;
                 }
 
-                var shipInfoList = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clcard.LOGICALREF);
+                var shipInfoList = clcard != null ? Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clcard.LOGICALREF) : new List<LG_FFF_SHIPINFO>();
                 var shipInfo = shipInfoList.FirstOrDefault(x => x.CODE.Trim() == dispatch.Opsiyon3?.Trim());
 
-                var firmInfo = new DeltaDatebase().Firma.FindByIdent(dispatch.CariNo);
+                var firmInfo = dispatch.CariNo != null ? new DeltaDatebase().Firma.FindByIdent(dispatch.CariNo) : null;
                 if (shipInfo == null && dispatch.CariNo != null && dispatch.Opsiyon3 != null)
                 {
                     var shipinforesult = new DeltaDatebase().Irsaliye.FindByFirmaAdVeAdres(dispatch.Status, dispatch.Opsiyon3);
@@ -934,28 +943,29 @@ namespace E_DONUSUM.Modules.Delta.Forms
                         var frmAdres = new FormDeltaAdresSevkiyet();
                         frmAdres.teKodu.Text = dispatch.Opsiyon3;
                         frmAdres.teUnvan.Text = dispatch.Firm;
-                        frmAdres.ShowDialog();
-
-                        shipInfo = new LG_FFF_SHIPINFO();
-                        shipInfo.CLIENTREF = clcard.LOGICALREF;
-                        shipInfo.CODE = frmAdres.teKodu.Text;
-                        shipInfo.NAME = frmAdres.teUnvan.Text;
-                        shipInfo.ADDR1 = frmAdres.teAdres.Text;
-                        shipInfo.TITLE = frmAdres.teAciklamsi.Text;
-                        shipInfo.COUNTRYCODE = "TR";
-                        shipInfo.COUNTRY = "TÜRKİYE";
-                        shipInfo.CITY = "KASTAMONU";
-                        shipInfo.TOWN = frmAdres.tellce.Text;
-                        shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
-                        shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
-
-                        if (frmAdres.teKodu.Text?.Length > 24)
+                        if (frmAdres.ShowDialog() == DialogResult.OK)
                         {
-                            this.ShowError(" Kodu 24 Karakter'den Büyük Olmamalı. ", "Hata");
-                            errors.Add("'" + dispatch.Firm + "' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.");
-                            continue;
+                            shipInfo = new LG_FFF_SHIPINFO();
+                            shipInfo.CLIENTREF = clcard.LOGICALREF;
+                            shipInfo.CODE = frmAdres.teKodu.Text;
+                            shipInfo.NAME = frmAdres.teUnvan.Text;
+                            shipInfo.ADDR1 = frmAdres.teAdres.Text;
+                            shipInfo.TITLE = frmAdres.teAciklamsi.Text;
+                            shipInfo.COUNTRYCODE = "TR";
+                            shipInfo.COUNTRY = "TÜRKİYE";
+                            shipInfo.CITY = "KASTAMONU";
+                            shipInfo.TOWN = frmAdres.tellce.Text;
+                            shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
+                            shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
+
+                            if (frmAdres.teKodu.Text?.Length > 24)
+                            {
+                                this.ShowError(" Kodu 24 Karakter'den Büyük Olmamalı. ", "Hata");
+                                errors.Add("'" + dispatch.Firm + "' carisi için tanımlı olan adres başlığı 24 karakteri geçmemelidir.");
+                                continue;
+                            }
+                            Program.FirmContext.SHIPINFO.Ekle(shipInfo);
                         }
-                        Program.FirmContext.SHIPINFO.Ekle(shipInfo);
                     }
                 }
 
@@ -1093,7 +1103,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                 catch
                 {
                     dispatch.Opsiyon11 = fiche.LOGICALREF.ToString();
-                    database.Irsaliye.UpdateOpsiyon11(dispatch.SevkNo, int.Parse(fiche.FICHENO));
+                    database.Irsaliye.UpdateOpsiyon11(dispatch.SevkNo, fiche.LOGICALREF);
                 }
             }
 
@@ -1145,7 +1155,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
 
             // CAPIFIRM is also the firm that the print XML is built with.
             Program.CAPIFIRM = tmpCapifirm.First(x => x.NR == E_DONUSUM.Data.LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = tmpCapiperiod.First(x => x.NR == E_DONUSUM.Data.LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = tmpCapiperiod.First(x => x.FIRMNR == E_DONUSUM.Data.LogoDbSettings.FirmNumber && x.NR == E_DONUSUM.Data.LogoDbSettings.PeriodNumber);
 
             Program.FirmContext = Program.LogoContext.GetFirmContext((int)Program.CAPIFIRM.NR);
             Program.PeriodContext = Program.FirmContext.GetPeriodContext((int)Program.CAPIPERIOD.NR);

@@ -64,8 +64,10 @@ namespace E_DONUSUM.Modules.Delta.Forms
             teCariAmber.Text = DeltaParameters.CariAmber;
 
             // Firms must load first: LoadPeriods reads the selected firm, and selecting a firm
-            // also raises SelectedIndexChanged, which reloads periods.
+            // also raises SelectedIndexChanged, which reloads periods and clears the saved
+            // period, so the saved period is set again for this load.
             LoadFirms();
+            _periodNo = DeltaParameters.PeriodNumber;
             LoadPeriods();
         }
 
@@ -128,7 +130,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             List<L_CAPIPERIOD> liPeriods = Program.LogoContext.CAPIPERIOD.Listele();
 
             Program.CAPIFIRM = liFirms.First(x => x.NR == LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = liPeriods.First(x => x.NR == LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = liPeriods.First(x => x.FIRMNR == LogoDbSettings.FirmNumber && x.NR == LogoDbSettings.PeriodNumber);
 
             Program.FirmContext = Program.LogoContext.GetFirmContext(Program.CAPIFIRM.NR);
             Program.PeriodContext = Program.FirmContext.GetPeriodContext(Program.CAPIPERIOD.NR);

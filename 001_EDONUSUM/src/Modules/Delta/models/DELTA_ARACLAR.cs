@@ -11,11 +11,8 @@ namespace E_DONUSUM.Modules.Delta.models
         public long ID { get; set; }
         [MaxLength(13)]
         public string Plate { get; set; }
-        [MaxLength(10)]
         public float Tare { get; set; }
-        [MaxLength(20)]
         public short FixTare { get; set; }
-        [MaxLength(20)]
         public short FixTruck { get; set; }
         public DateTime? TDate { get; set; }
         public DateTime? TTime { get; set; }

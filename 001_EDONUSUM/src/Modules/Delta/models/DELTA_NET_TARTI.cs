@@ -73,22 +73,16 @@ namespace E_DONUSUM.Modules.Delta.models
         /// <summary>
         /// Weights here are non-nullable float, so a missing reading shows as 0, not null.
         /// </summary>
-        [MaxLength(50)]
         public float FirstWeigth { get; set; }
 
-        [MaxLength(50)]
         public float SecondWeigth { get; set; }
-        [MaxLength(50)]
         public float Net { get; set; }
         [MaxLength(50)]
         public string KonteynerNo { get; set; }
-        [MaxLength(50)]
         public float KonteynerPayload { get; set; }
-        [MaxLength(50)]
         public float KonteynerTare { get; set; }
         [MaxLength(25)]
         public string UserName { get; set; }
-        [MaxLength(50)]
         public short Deleted { get; set; }
         [MaxLength(25)]
         public string DeletedUserName { get; set; }

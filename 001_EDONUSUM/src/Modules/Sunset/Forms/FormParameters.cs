@@ -103,7 +103,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms
             List<L_CAPIPERIOD> liPeriods = Program.LogoContext.CAPIPERIOD.Listele();
 
             Program.CAPIFIRM = liFirms.First(x => x.NR == LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = liPeriods.First(x => x.NR == LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = liPeriods.First(x => x.FIRMNR == LogoDbSettings.FirmNumber && x.NR == LogoDbSettings.PeriodNumber);
 
             Program.FirmContext = Program.LogoContext.GetFirmContext(Program.CAPIFIRM.NR);
             Program.PeriodContext = Program.FirmContext.GetPeriodContext(Program.CAPIPERIOD.NR);

@@ -187,6 +187,12 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                         continue;
                     }
                 }
+                // A note without a concrete code aborts the whole batch here, before any slip is
+                // posted, as in the second-company posting.
+                if (dispatch.BETON_KODU == null) {
+                    FormExtensions.ShowError(this, $"Malzeme Kodu bulunamadı.", "Hata");
+                    return;
+                }
                 // BETON_KODU is trimmed because the code is compared exactly against Logo item
                 // fields.
                 string malzemeKodu = dispatch.BETON_KODU.Trim(); // default
@@ -250,19 +256,21 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 }
                 // Cari hesabın tanımında yoksa, Sunset'ten geldi ise öncelikle şantiye id null veya -1 olabiliyor onu kontrol edip işlemeden geçebiliriz
                 // Cari hesabın tanımlarından uygun olan şantiyeyi getirip ardından da stok fiş bilgisini oluşturup oradaki carinin sevkiyat bilgilerine şantiyeyi işaret ettiriyoruz
-                var shipinfoList = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clCard.LOGICALREF);
+                var shipinfoList = clCard != null ? Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clCard.LOGICALREF) : new List<LG_FFF_SHIPINFO>();
                 // A customer's delivery address matches the note's site when the address CODE
                 // equals SANTIYE_ID as text, for example site 17 matches CODE "17". A null site id
                 // matches nothing.
                 var shipInfo = shipinfoList.FirstOrDefault(x => dispatch.SANTIYE_ID.HasValue && x.CODE == dispatch.SANTIYE_ID.Value.ToString());
-                // Only a positive site id creates a missing address. A null, 0 or -1 id leaves the
-                // slip without one, and SHIPINFOREF becomes 0.
-                if (shipInfo == null && dispatch.SANTIYE_ID > 0) {
+                // Only a positive site id of a note with a customer card creates a missing address.
+                // A null, 0 or -1 id, or no card, leaves the slip without one, and SHIPINFOREF
+                // becomes 0.
+                if (shipInfo == null && clCard != null && dispatch.SANTIYE_ID > 0) {
                     var db2 = new Data.SunsetDatabase();
                     var defineWork = db2.Santiye.FindById(dispatch.SANTIYE_ID.Value);
                     if (defineWork != null) {
                         // The site name is cut to fit the fields: 50 characters for name and
-                        // title, 200 for the first address line.
+                        // title, 200 for the first address line; the postal code takes at most
+                        // the first 5 characters of the fax.
                         shipInfo = new LG_FFF_SHIPINFO() {
                             CLIENTREF = clCard.LOGICALREF,
                             CODE = dispatch.SANTIYE_ID.Value.ToString(),
@@ -272,7 +280,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                             COUNTRYCODE = "TR",
                             COUNTRY = "TÜRKİYE",
                             SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32(),
-                            POSTCODE = defineWork.FAX.Substring(0, 5),
+                            POSTCODE = defineWork.FAX?.Substring(0, Math.Min(defineWork.FAX.Length, 5)) ?? string.Empty,
                             CITY = defineWork.KENT,
                             TOWN = defineWork.ILCE,
                         };
@@ -326,12 +334,12 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 var driverName = string.Join(" ", driverNameParts.Take(Math.Max(driverNameParts.Length - 1, 1))); // ad
                 var driverSurname = driverNameParts.Length > 1 ? driverNameParts.Last() : string.Empty; // soyad
                 var db3 = new Data.SunsetDatabase();
-                var soforBilgisi = db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value);
+                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
                 fiche.EINVOICEDET = new LG_FFF_PP_EINVOICEDET() {
                     DRIVERNAME1 = driverName,
                     DRIVERSURNAME1 = driverSurname,
                     PLATENUM1 = dispatch.KAMYON_PLAKA,
-                    DRIVERTCKNO1 = soforBilgisi.TELEFON1,
+                    DRIVERTCKNO1 = soforBilgisi?.TELEFON1,
                 };
                 // Each slip carries exactly one material line, numbered 1. It inherits the slip's
                 // transaction code, date, time and customer so the two stay consistent.
@@ -440,10 +448,11 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                     SaveToLogoDBCari();
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
                 }
-                catch (Exception) {
+                catch (Exception ex) {
                     // On any exception the contexts are put back to the opening firm and period,
-                    // and the error goes no further.
+                    // and the error is shown.
                     ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                    FormExtensions.ShowError(this, ex.Message, "Hata");
                 }
             }
             else if (cboxEIrsaliyeAktarım.Checked && !Modules.Sunset.Data.SunsetParameters.CariAktarmi) //Sadece e-irsaliye aktarılsın
@@ -453,8 +462,12 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             else if (!cboxEIrsaliyeAktarım.Checked && Modules.Sunset.Data.SunsetParameters.CariAktarmi) //Sadece cariler aktarılsın
             {
                 ProgramBilgileriniAyarla(Modules.Sunset.Data.SunsetParameters.FirmNumber, Modules.Sunset.Data.SunsetParameters.PeriodNumber);
-                SaveToLogoDBCari();
-                ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                try {
+                    SaveToLogoDBCari();
+                }
+                finally {
+                    ProgramBilgileriniAyarla(CurrentFirmNumber, CurrentPeriodNumber);
+                }
             }
             else //Hem e-İrsaliye aktar hemde cariler aktarılamaz
             {
@@ -741,9 +754,9 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 }
                 // Cari hesabın tanımında yoksa, Sunset'ten geldi ise öncelikle şantiye id null veya -1 olabiliyor onu kontrol edip işlemeden geçebiliriz
                 // Cari hesabın tanımlarından uygun olan şantiyeyi getirip ardından da stok fiş bilgisini oluşturup oradaki carinin sevkiyat bilgilerine şantiyeyi işaret ettiriyoruz
-                var shipinfoList = Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clCard.LOGICALREF);
+                var shipinfoList = clCard != null ? Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clCard.LOGICALREF) : new List<LG_FFF_SHIPINFO>();
                 var shipInfo = shipinfoList.FirstOrDefault(x => dispatch.SANTIYE_ID.HasValue && x.CODE == dispatch.SANTIYE_ID.Value.ToString());
-                if (shipInfo == null && dispatch.SANTIYE_ID > 0) {
+                if (shipInfo == null && clCard != null && dispatch.SANTIYE_ID > 0) {
                     var db2 = new Data.SunsetDatabase();
                     var defineWork = db2.Santiye.FindById(dispatch.SANTIYE_ID.Value);
                     if (defineWork != null) {
@@ -756,7 +769,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                             COUNTRYCODE = "TR",
                             COUNTRY = "TÜRKİYE",
                             SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32(),
-                            POSTCODE = defineWork.FAX.Substring(0, 5),
+                            POSTCODE = defineWork.FAX?.Substring(0, Math.Min(defineWork.FAX.Length, 5)) ?? string.Empty,
                             CITY = defineWork.KENT,
                             TOWN = defineWork.ILCE,
                         };
@@ -802,12 +815,12 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 var driverName = string.Join(" ", driverNameParts.Take(Math.Max(driverNameParts.Length - 1, 1))); // ad
                 var driverSurname = driverNameParts.Length > 1 ? driverNameParts.Last() : string.Empty; // soyad
                 var db3 = new Data.SunsetDatabase();
-                var soforBilgisi = db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value);
+                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
                 fiche.EINVOICEDET = new LG_FFF_PP_EINVOICEDET() {
                     DRIVERNAME1 = driverName,
                     DRIVERSURNAME1 = driverSurname,
                     PLATENUM1 = dispatch.KAMYON_PLAKA,
-                    DRIVERTCKNO1 = soforBilgisi.TELEFON1, // sunsetten gelen telefon no
+                    DRIVERTCKNO1 = soforBilgisi?.TELEFON1, // sunsetten gelen telefon no
                 };
                 fiche.STLINES.Add(new LG_FFF_PP_STLINE() {
                     STOCKREF = logoItem.LOGICALREF,
@@ -884,7 +897,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             var capiList = Program.LogoContext.CAPIFIRM.Listele();
             var capiPeriodList = Program.LogoContext.CAPIPERIOD.Listele();
             Program.CAPIFIRM = capiList.First(x => x.NR == E_DONUSUM.Data.LogoDbSettings.FirmNumber);
-            Program.CAPIPERIOD = capiPeriodList.First(x => x.NR == E_DONUSUM.Data.LogoDbSettings.PeriodNumber);
+            Program.CAPIPERIOD = capiPeriodList.First(x => x.FIRMNR == E_DONUSUM.Data.LogoDbSettings.FirmNumber && x.NR == E_DONUSUM.Data.LogoDbSettings.PeriodNumber);
             // The period context comes from the new firm context, so this order must be kept.
             Program.FirmContext = Program.LogoContext.GetFirmContext(Program.CAPIFIRM.NR);
             Program.PeriodContext = Program.FirmContext.GetPeriodContext(Program.CAPIPERIOD.NR);
