@@ -31,7 +31,7 @@ Friend Class ProgramKayitForm
     ''' """"kullanıcıya bırakılırsa yanlış yazım sonucu diğer bayilere
     ''' """"zarar verebilir.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub ProgramKayitForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' The province list is filled before Oku so that a province from the file appears in a
         ' list that already exists.
         For Each il In Tanimlar.Iller

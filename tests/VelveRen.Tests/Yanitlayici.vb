@@ -1,5 +1,5 @@
 ''' <summary>
-''' Answers the modal forms and message boxes that a job opens, in order: each step waits until a form
+''' Answers the modal forms and message boxes that a call opens, in order: each step waits until a form
 ''' of its type is the newest visible one. A fresh timer is started before each step, so a step that
 ''' opens a nested modal form (a message box) is answered by the next step. After 30 seconds the
 ''' newest form is closed so that a test never hangs.
