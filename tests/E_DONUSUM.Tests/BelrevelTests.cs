@@ -20,7 +20,7 @@ using Xunit;
 namespace E_DONUSUM.Tests
 {
     /// <summary>
-    /// The Belrevel module (jobs 30-36) as MainForm opens it, against the SQL stand-in's BELREVEL
+    /// The Belrevel module as MainForm opens it, against the SQL stand-in's BELREVEL
     /// and LOGO databases. Each test makes its own notes in END_PR{month}{year} of this and the
     /// previous month, and its own Logo cards, items and number templates.
     /// </summary>
@@ -89,8 +89,7 @@ namespace E_DONUSUM.Tests
         int LogoCards(int nr)
         {
             var firm = Program.LogoContext.GetFirmContext(nr);
-            var unit = new LG_FFF_UNITSETL { UNITSETREF = _recipe, CODE = "M3", NAME = "METREKÜP", GLOBALCODE = "MTQ", MAINUNIT = 1 };
-            firm.UNITSETL.Ekle(unit);
+            firm.UNITSETL.Ekle(new LG_FFF_UNITSETL { UNITSETREF = _recipe, CODE = "M3", NAME = "METREKÜP", GLOBALCODE = "MTQ", MAINUNIT = 1 });
             firm.ITEMS.Ekle(new LG_FFF_ITEMS { CODE = _recipe.ToString(), NAME = "C30 BETON " + _p, UNITSETREF = _recipe, VAT = 20 });
             var card = new LG_FFF_CLCARD { CODE = _cust.ToString(), DEFINITION_ = "MÜŞTERİ " + _p, EDINO = _p, ACCEPTEINV = 1, CITY = "ANKARA", COUNTRY = "TÜRKİYE" };
             firm.CLCARD.Ekle(card);

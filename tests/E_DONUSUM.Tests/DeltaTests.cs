@@ -23,7 +23,7 @@ using Xunit;
 namespace E_DONUSUM.Tests
 {
     /// <summary>
-    /// The Delta module (jobs 37-43): FormDeltaDispatchList as MainForm opens it, over the SQL
+    /// The Delta module: FormDeltaDispatchList as MainForm opens it, over the SQL
     /// stand-in's DELTA and LOGO databases. Each test makes its own firm, component and weighings
     /// (dated today), and the matching Logo card, item, main unit and ship-to address.
     /// </summary>

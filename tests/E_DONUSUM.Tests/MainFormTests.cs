@@ -54,12 +54,11 @@ namespace E_DONUSUM.Tests
 
         public static LG_FFF_PP_INVOICE Invoice(DateTime day, string ficheNo, LG_FFF_CLCARD card, INVOICE_EINVOICE einvoice = INVOICE_EINVOICE.KagitFatura, INVOICE_TRCODE trcode = INVOICE_TRCODE.ToptanSatisFaturasi)
         {
-            var invoice = new LG_FFF_PP_INVOICE
+            return new LG_FFF_PP_INVOICE
             {
                 TRCODE = trcode, FICHENO = ficheNo, DOCODE = "", DATE_ = day, DOCDATE = day, CLIENTREF = card?.LOGICALREF ?? 0, EINVOICE = einvoice,
                 GUID = Guid.NewGuid().ToString().ToUpper(), TOTALVAT = 20, TOTALDISCOUNTED = 100, GROSSTOTAL = 100, NETTOTAL = 120, TRNET = 120, REPORTRATE = 1, REPORTNET = 120
             };
-            return invoice;
         }
 
         public static LG_FFF_PP_INVOICE Add(LG_FFF_PP_INVOICE invoice)

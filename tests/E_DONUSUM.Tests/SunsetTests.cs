@@ -20,7 +20,7 @@ using Xunit;
 namespace E_DONUSUM.Tests
 {
     /// <summary>
-    /// The Sunset module (jobs 23-29): FormSunsetDispatchList as MainForm opens it, over the SQL
+    /// The Sunset module: FormSunsetDispatchList as MainForm opens it, over the SQL
     /// stand-in's SUNSET and LOGO databases. Each test makes its own customer, site, driver, recipe
     /// and notes (dated today), and the matching Logo card, item and main unit.
     /// </summary>
