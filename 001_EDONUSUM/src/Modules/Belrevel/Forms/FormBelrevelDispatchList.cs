@@ -143,9 +143,9 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         // This lookup is not limited by transaction code. Any stock voucher
                         // carrying LASTASGND counts as proof that the template and the voucher
                         // table agree.
-                        var test = Program.PeriodContext.STFICHE.FisNumarasiIleBul(logoNumarator.LASTASGND);
+                        var ficheForNoSablon = Program.PeriodContext.STFICHE.FisNumarasiIleBul(logoNumarator.LASTASGND);
 
-                        if (test == null)
+                        if (ficheForNoSablon == null)
                         {
                             this.ShowError($"Fiş şablonundaki son eklenen irsaliye numarası ('{logoNumarator.LASTASGND}') ile bir kayıt bulunamadı.{Environment.NewLine}Fiş numara atlama durumu olduğu için devam edilemiyor.", "Hata");
                             return;
@@ -467,7 +467,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         if (!this.AskQuestion($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işlensin mi?", "Dikkat")) return;
                     }
 
-                    var metDb = new BelrevelDatabase();
+                    var db = new BelrevelDatabase();
 
                     Program.Logger.Log($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işleniyor.");
                     foreach (var stokFisi in eIrsaliyeList)
@@ -484,7 +484,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         // transferred after RefreshData, without reloading.
                         dispatch.DESC8 = stokFisi.LOGICALREF.ToString();
 
-                        metDb.Irsaliye.IrsaliyeFisReferansiniGuncelle(dispatch.YEAR, dispatch.MONTH, dispatch.NUMBER, stokFisi.LOGICALREF);
+                        db.Irsaliye.IrsaliyeFisReferansiniGuncelle(dispatch.YEAR, dispatch.MONTH, dispatch.NUMBER, stokFisi.LOGICALREF);
                     }
                     Program.Logger.Log($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işlendi.");
 
@@ -592,10 +592,10 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
         {
             // Only the e-dispatch marker DESC8 colours a row. HighPriority lets this colour
             // override selection and focus styling.
-            var eIrsaliyeView = (PR)gridView1.GetRow(e.RowHandle);
-            if (eIrsaliyeView == null) return;
+            var dispatch = (PR)gridView1.GetRow(e.RowHandle);
+            if (dispatch == null) return;
 
-            if (!string.IsNullOrWhiteSpace(eIrsaliyeView.DESC8))
+            if (!string.IsNullOrWhiteSpace(dispatch.DESC8))
             {
                 e.HighPriority = true;
                 e.Appearance.ForeColor = Color.DarkRed;
@@ -649,10 +649,10 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         {
                             // The square code is rebuilt from the stored voucher date plus FTIME,
                             // so it matches the data written at transfer time.
-                            var ettn = stokFisi.DATE_.Date.Add(stokFisi.FTIME.ToLogoTime());
-                            var operatorxx = BelrevelParameters.Operator;
+                            var ficheTime = stokFisi.DATE_.Date.Add(stokFisi.FTIME.ToLogoTime());
+                            var operatorName = BelrevelParameters.Operator;
                             var vergiNo = BelrevelParameters.FirmaVergiNo;
-                            var squareCode = DispatchSquareCodeCreator.Create(dispatch, ettn, stokFisi.FICHENO, vergiNo);
+                            var squareCode = DispatchSquareCodeCreator.Create(dispatch, ficheTime, stokFisi.FICHENO, vergiNo);
 
                             // The first barcode encodes the voucher GUID, and the second encodes
                             // the square-code data.
@@ -668,9 +668,9 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                             // The extra element is built with the cac and cbc namespaces taken
                             // from the root element, so it sits in the same namespaces as the
                             // generated document.
-                            var ns0 = xml.Document.Elements().First().GetNamespaceOfPrefix("cac");
-                            var ns1 = xml.Document.Elements().First().GetNamespaceOfPrefix("cbc");
-                            var element = DispatchSquareCodeCreator.CreateXml(ns0, ns1, dispatch, operatorxx);
+                            var cac = xml.Document.Elements().First().GetNamespaceOfPrefix("cac");
+                            var cbc = xml.Document.Elements().First().GetNamespaceOfPrefix("cbc");
+                            var element = DispatchSquareCodeCreator.CreateXml(cac, cbc, dispatch, operatorName);
 
                             xml.Document.Elements().FirstOrDefault()?.Add(element);
 
@@ -983,7 +983,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         if (!this.AskQuestion($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işlensin mi?", "Dikkat")) return;
                     }
 
-                    var metDb = new BelrevelDatabase();
+                    var db = new BelrevelDatabase();
 
                     Program.Logger.Log($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işleniyor.");
                     foreach (var stokFisi in eIrsaliyeList)
@@ -997,7 +997,7 @@ namespace E_DONUSUM.Modules.Belrevel.Forms
                         // wholesale write-back, keeping the two transfers' markers separate.
                         dispatch.DESC7 = stokFisi.LOGICALREF.ToString();
 
-                        metDb.Irsaliye.IrsaliyeFisReferansiniGuncelleCari(dispatch.YEAR, dispatch.MONTH, dispatch.NUMBER, stokFisi.LOGICALREF);
+                        db.Irsaliye.IrsaliyeFisReferansiniGuncelleCari(dispatch.YEAR, dispatch.MONTH, dispatch.NUMBER, stokFisi.LOGICALREF);
                     }
                     Program.Logger.Log($"{eIrsaliyeList.Count} adet irsaliye Logo'ya işlendi.");
 
