@@ -111,35 +111,35 @@ namespace E_DONUSUM.Forms
             // therefore the same list on both tabs.
             RepositoryItemLookUpEdit comboBoxItems1RepositoryItem = NewEditor();
             comboBoxItems1RepositoryItem.DataSource = comboBoxItems1;
-            EditorRow rowFatura = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[0];
-            rowFatura.Properties.RowEdit = comboBoxItems1RepositoryItem;
+            EditorRow rowEFatura = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[0];
+            rowEFatura.Properties.RowEdit = comboBoxItems1RepositoryItem;
 
             EditorRow cariRowEFatura = (EditorRow)pgcCariFisSablonlari.Rows[0].ChildRows[0];
             cariRowEFatura.Properties.RowEdit = comboBoxItems1RepositoryItem;
 
-            RepositoryItemLookUpEdit comboBoxItem2sRepositoryItem = NewEditor();
-            comboBoxItem2sRepositoryItem.DataSource = comboBoxItems2;
-            EditorRow rowIrsaliye = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[1];
-            rowIrsaliye.Properties.RowEdit = comboBoxItem2sRepositoryItem;
+            RepositoryItemLookUpEdit comboBoxItems2RepositoryItem = NewEditor();
+            comboBoxItems2RepositoryItem.DataSource = comboBoxItems2;
+            EditorRow rowEArsiv = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[1];
+            rowEArsiv.Properties.RowEdit = comboBoxItems2RepositoryItem;
 
             EditorRow cariRowEArsiv = (EditorRow)pgcCariFisSablonlari.Rows[0].ChildRows[1];
-            cariRowEArsiv.Properties.RowEdit = comboBoxItem2sRepositoryItem;
+            cariRowEArsiv.Properties.RowEdit = comboBoxItems2RepositoryItem;
 
-            RepositoryItemLookUpEdit comboBoxItem3sRepositoryItem = NewEditor();
-            comboBoxItem3sRepositoryItem.DataSource = comboBoxItems3;
-            EditorRow row8Proforma = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[2];
-            row8Proforma.Properties.RowEdit = comboBoxItem3sRepositoryItem;
+            RepositoryItemLookUpEdit comboBoxItems3RepositoryItem = NewEditor();
+            comboBoxItems3RepositoryItem.DataSource = comboBoxItems3;
+            EditorRow rowEArsivInternet = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[2];
+            rowEArsivInternet.Properties.RowEdit = comboBoxItems3RepositoryItem;
 
             EditorRow cariRowEArsivInternet = (EditorRow)pgcCariFisSablonlari.Rows[0].ChildRows[2];
-            cariRowEArsivInternet.Properties.RowEdit = comboBoxItem3sRepositoryItem;
+            cariRowEArsivInternet.Properties.RowEdit = comboBoxItems3RepositoryItem;
 
             RepositoryItemLookUpEdit comboBoxItems11RepositoryItem = NewEditor();
             comboBoxItems11RepositoryItem.DataSource = comboBoxItems11;
-            EditorRow row13Teklif = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[3];
-            row13Teklif.Properties.RowEdit = comboBoxItems11RepositoryItem;
+            EditorRow rowEIrsaliye = (EditorRow)pgcFisSablonlari.Rows[0].ChildRows[3];
+            rowEIrsaliye.Properties.RowEdit = comboBoxItems11RepositoryItem;
 
-            EditorRow cariRowSiparis = (EditorRow)pgcCariFisSablonlari.Rows[0].ChildRows[3];
-            cariRowSiparis.Properties.RowEdit = comboBoxItems11RepositoryItem;
+            EditorRow cariRowEIrsaliye = (EditorRow)pgcCariFisSablonlari.Rows[0].ChildRows[3];
+            cariRowEIrsaliye.Properties.RowEdit = comboBoxItems11RepositoryItem;
 
             #endregion
         }
@@ -154,20 +154,20 @@ namespace E_DONUSUM.Forms
                 // must match the stored document codes.
                 var trcode = Enum.Parse(enumType, item.Properties.FieldName);
 
-                var comboboxItems13 = nums.Where(x => x.DOCIDEN == (short)trcode && x.EFFSDATE <= today && today <= x.EFFEDATE).Select(x => new ComboBoxItem { LOGICALREF = x.LOGICALREF, NUMBER = x.LASTASGND }).ToList();
+                var comboBoxItems = nums.Where(x => x.DOCIDEN == (short)trcode && x.EFFSDATE <= today && today <= x.EFFEDATE).Select(x => new ComboBoxItem { LOGICALREF = x.LOGICALREF, NUMBER = x.LASTASGND }).ToList();
 
-                RepositoryItemLookUpEdit comboboxItems13RepositoryItem = NewEditor();
-                comboboxItems13RepositoryItem.DataSource = comboboxItems13;
+                RepositoryItemLookUpEdit comboBoxItemsRepositoryItem = NewEditor();
+                comboBoxItemsRepositoryItem.DataSource = comboBoxItems;
 
-                item.Properties.RowEdit = comboboxItems13RepositoryItem;
+                item.Properties.RowEdit = comboBoxItemsRepositoryItem;
                 // A stored value of 0 means no template has been chosen yet. Only then is the
                 // first template valid today filled in; a saved choice is kept even if its
                 // template has expired.
                 var value = (int)_settings.FicheNumbers.GetType().GetProperty(item.Properties.FieldName).GetValue(_settings.FicheNumbers);
                 // When no template is valid today the value stays 0, and the lookup shows it as an
                 // empty cell.
-                if (value == 0 && comboboxItems13.Count > 0)
-                    _settings.FicheNumbers.GetType().GetProperty(item.Properties.FieldName).SetValue(_settings.FicheNumbers, comboboxItems13.First().LOGICALREF);
+                if (value == 0 && comboBoxItems.Count > 0)
+                    _settings.FicheNumbers.GetType().GetProperty(item.Properties.FieldName).SetValue(_settings.FicheNumbers, comboBoxItems.First().LOGICALREF);
             }
         }
 
