@@ -120,7 +120,7 @@ namespace E_DONUSUM
                 if (CAPIFIRM == null)
                     return $"logo.ini içindeki firma numarası ({LogoDbSettings.FirmNumber}) Logo'da bulunamadı.";
 
-                CAPIPERIOD = LogoContext.CAPIPERIOD.FirmaDonemleriniAl((int)CAPIFIRM.NR).FirstOrDefault(x => x.NR == LogoDbSettings.PeriodNumber);
+                CAPIPERIOD = LogoContext.CAPIPERIOD.FirmaDonemleriniAl(CAPIFIRM.NR).FirstOrDefault(x => x.NR == LogoDbSettings.PeriodNumber);
                 if (CAPIPERIOD == null)
                     return $"logo.ini içindeki dönem numarası ({LogoDbSettings.PeriodNumber}) {CAPIFIRM.NR} numaralı firmada bulunamadı.";
             }
@@ -129,8 +129,8 @@ namespace E_DONUSUM
                 return $"Logo veritabanına bağlanılamadı. logo.ini ayarlarını kontrol ediniz.{Environment.NewLine}{ex.Message}";
             }
 
-            FirmContext = LogoContext.GetFirmContext((int)CAPIFIRM.NR);
-            PeriodContext = FirmContext.GetPeriodContext((int)CAPIPERIOD.NR);
+            FirmContext = LogoContext.GetFirmContext(CAPIFIRM.NR);
+            PeriodContext = FirmContext.GetPeriodContext(CAPIPERIOD.NR);
             FirmServiceContext = new FirmServiceContext(FirmContext);
             PeriodServiceContext = new PeriodServiceContext(PeriodContext);
             Database = csb.InitialCatalog;

@@ -44,9 +44,9 @@ namespace E_DONUSUM.Data
                     if (parameters != null) command.Parameters.AddRange(parameters);
                     using (var adapter = new SqlDataAdapter(command))
                     {
-                        var dataSet = new DataTable();
-                        adapter.Fill(dataSet);
-                        return dataSet;
+                        var dataTable = new DataTable();
+                        adapter.Fill(dataTable);
+                        return dataTable;
                     }
                 }
             }

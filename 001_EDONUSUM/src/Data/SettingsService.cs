@@ -61,8 +61,7 @@ namespace E_DONUSUM.Data
             PropertyInfo[] properties = settings.FicheNumbers.GetType().GetProperties();
             foreach (PropertyInfo property in properties)
             {
-                var value = $"{property.Name}={property.GetValue(settings.FicheNumbers)}";
-                lines.Add(value);
+                lines.Add($"{property.Name}={property.GetValue(settings.FicheNumbers)}");
             }
 
             File.WriteAllLines(FICHE_NUMBERS_FILE_PATH, lines);

@@ -20,8 +20,8 @@ namespace E_DONUSUM.Forms
         {
             // Item order matters: the saved EArsivTur is an index, so index 0 maps to mode 1 and
             // index 1 maps to mode 2.
-            this.rgGonderimSekli.Properties.Items.Add(new DevExpress.XtraEditors.Controls.RadioGroupItem((Logo.Models.EARCHIVEDET_SENDMOD)1, "Kağıt"));
-            this.rgGonderimSekli.Properties.Items.Add(new DevExpress.XtraEditors.Controls.RadioGroupItem((Logo.Models.EARCHIVEDET_SENDMOD)2, "Elektronik"));
+            this.rgGonderimSekli.Properties.Items.Add(new DevExpress.XtraEditors.Controls.RadioGroupItem(Logo.Models.EARCHIVEDET_SENDMOD.Kagit, "Kağıt"));
+            this.rgGonderimSekli.Properties.Items.Add(new DevExpress.XtraEditors.Controls.RadioGroupItem(Logo.Models.EARCHIVEDET_SENDMOD.Elektronik, "Elektronik"));
 
             this.teFisBaslangicNo.Properties.MaxLength = FICHE_NO_LENGTH;
 

@@ -283,8 +283,8 @@ namespace E_DONUSUM.Forms
                 return;
             }
 
-            List<LG_FFF_PP_INVOICE> filtrelenmisFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE == 0).ToList();
-            List<LG_FFF_PP_INVOICE> filtrelenmeyenFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE != 0).ToList();
+            List<LG_FFF_PP_INVOICE> filtrelenmisFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE == INVOICE_EINVOICE.KagitFatura).ToList();
+            List<LG_FFF_PP_INVOICE> filtrelenmeyenFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE != INVOICE_EINVOICE.KagitFatura).ToList();
 
             List<LG_FFF_PP_INVOICE> eArsivKagitFaturalar = filtrelenmisFaturalar.Where(x => x.CLCARD != null && !x.CLCARD.EFaturaMukellefiMi()).ToList();
             if (eArsivKagitFaturalar.Count == 0)
@@ -402,8 +402,8 @@ namespace E_DONUSUM.Forms
                 return;
             }
 
-            List<LG_FFF_PP_INVOICE> filtrelenmisFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE == 0).ToList();
-            List<LG_FFF_PP_INVOICE> filtrelenmeyenFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE != 0).ToList();
+            List<LG_FFF_PP_INVOICE> filtrelenmisFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE == INVOICE_EINVOICE.KagitFatura).ToList();
+            List<LG_FFF_PP_INVOICE> filtrelenmeyenFaturalar = faturalar.Where(x => x.CLCARD != null && x.EINVOICE != INVOICE_EINVOICE.KagitFatura).ToList();
 
             List<LG_FFF_PP_INVOICE> eFaturaFaturalar = filtrelenmisFaturalar.Where(x => x.CLCARD != null && x.CLCARD.EFaturaMukellefiMi()).ToList();
             if (eFaturaFaturalar.Count == 0)
@@ -531,10 +531,10 @@ namespace E_DONUSUM.Forms
             // Only invoices already switched to e-invoice or e-archive need a number that passes
             // the e-invoice format check. Paper invoices are written without it. The first failing
             // invoice stops the transfer before anything is written.
-            var uniqIncomes = faturalar.FirstOrDefault(x => x.EINVOICE != INVOICE_EINVOICE.KagitFatura && !Program.PeriodContext.INVOICE.EFaturaNumarasiKontrolEt(x.FICHENO));
-            if (uniqIncomes != null)
+            var uygunsuzNumaraliFatura = faturalar.FirstOrDefault(x => x.EINVOICE != INVOICE_EINVOICE.KagitFatura && !Program.PeriodContext.INVOICE.EFaturaNumarasiKontrolEt(x.FICHENO));
+            if (uygunsuzNumaraliFatura != null)
             {
-                this.ShowError($"[{uniqIncomes.LOGICALREF}] '{uniqIncomes.FICHENO}' numaralı fatura e-fatura/e-arşiv için uygun fiş numarasına sahip değil", "Hata");
+                this.ShowError($"[{uygunsuzNumaraliFatura.LOGICALREF}] '{uygunsuzNumaraliFatura.FICHENO}' numaralı fatura e-fatura/e-arşiv için uygun fiş numarasına sahip değil", "Hata");
                 return;
             }
 

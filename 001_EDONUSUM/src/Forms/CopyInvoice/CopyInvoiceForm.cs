@@ -86,15 +86,15 @@ namespace E_DONUSUM.Forms.CopyInvoice
                 frm.ShowDialog();
             }
 
-            var faturaDonerSermayeReferanslari = new List<int>();
+            var seciliFaturaReferanslari = new List<int>();
             foreach (int rowHandle in rows)
             {
                 var fatura = (LG_FFF_PP_INVOICE)gvFaturalar.GetRow(rowHandle);
-                faturaDonerSermayeReferanslari.Add(fatura.LOGICALREF);
+                seciliFaturaReferanslari.Add(fatura.LOGICALREF);
             }
             // Only references are kept; Init reloads each invoice, so the listed rows are not the
             // objects that get saved.
-            _faturaReferanslari = faturaDonerSermayeReferanslari.ToArray();
+            _faturaReferanslari = seciliFaturaReferanslari.ToArray();
 
             // After preparing, the grid shows the copies, so selecting more rows has no meaning
             // until the next listing.
@@ -298,7 +298,7 @@ namespace E_DONUSUM.Forms.CopyInvoice
                     payTrans.CARDREF = fatura.CLCARD.LOGICALREF;
                     payTrans.MODULENR = MODULENR.BORC_ALACAK;
                     payTrans.TRCODE = (short)fatura.TRCODE;
-                    payTrans.PAYNO = (short)1;
+                    payTrans.PAYNO = 1;
                     payTrans.TRCURR = fatura.TRCURR;
                     payTrans.TRRATE = fatura.TRRATE;
                     // With no rate the payment's transaction total is 0.
@@ -397,8 +397,8 @@ namespace E_DONUSUM.Forms.CopyInvoice
             var stokFisiNumaralari = new Dictionary<STFICHE_TRCODE, string>();
             var stokFisiLDOCNUMReferanslari = new Dictionary<STFICHE_TRCODE, int>();
 
-            var ficheTypes = _faturalar.Where(x => x.STFICHE != null).Select(x => x.STFICHE).ToList();
-            var ficheTypeValues = ficheTypes.GroupBy(x => x.TRCODE).Select(x => x.Key).ToList();
+            var stokFisleri = _faturalar.Where(x => x.STFICHE != null).Select(x => x.STFICHE).ToList();
+            var ficheTypeValues = stokFisleri.GroupBy(x => x.TRCODE).Select(x => x.Key).ToList();
 
             if (service.HasSettings)
             {
@@ -412,7 +412,7 @@ namespace E_DONUSUM.Forms.CopyInvoice
 
             ficheTypeValues.ForEach(x => { if (stokFisiLDOCNUMReferanslari.ContainsKey(x) && stokFisiLDOCNUMReferanslari[x] > 0) stokFisiNumaralari.Add(x, Program.LogoContext.LDOCNUM.ReferansIleBul(stokFisiLDOCNUMReferanslari[x]).LASTASGND); else stokFisiNumaralari.Add(x, Program.PeriodContext.STFICHE.SonEklenenStokFisiniAl(x)?.FICHENO ?? "0000000001"); });
 
-            StokFisiNumarala(ficheTypes, stokFisiNumaralari);
+            StokFisiNumarala(stokFisleri, stokFisiNumaralari);
 
             #endregion Stok fişleri numaraları
         }
