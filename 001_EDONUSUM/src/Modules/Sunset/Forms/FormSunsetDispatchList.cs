@@ -202,8 +202,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                             // recipe without RECETE_NO, aborts the whole batch rather than
                             // skipping the row.
                             if (dispatch.RECETE_ID != null && dispatch.RECETE_ID > 0) {
-                                var db1 = new Data.SunsetDatabase();
-                                malzemeKodu = db1.Recete.ReferansIleBul(dispatch.RECETE_ID.Value)?.RECETE_NO;
+                                malzemeKodu = new Data.SunsetDatabase().Recete.ReferansIleBul(dispatch.RECETE_ID.Value)?.RECETE_NO;
                             }
                             else {
                                 FormExtensions.ShowError(this, $"Reçete bulunamadı. İrsaliye No: {dispatch.IRSALIYE_NO}. Reçete Id: {dispatch.RECETE_ID}", "Hata");
@@ -248,9 +247,9 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 }
                 // The quantity is posted in the item's main unit. An item whose unit set has no
                 // line with MAINUNIT = 1 is skipped.
-                var basketUnitLines = Program.FirmContext.UNITSETL.BirimSetiReferansiIleBul(logoItem.UNITSETREF);
-                var basketUnitLine = basketUnitLines?.FirstOrDefault(x => x.MAINUNIT == 1);
-                if (basketUnitLine == null) {
+                var unitSetLines = Program.FirmContext.UNITSETL.BirimSetiReferansiIleBul(logoItem.UNITSETREF);
+                var mainUnitLine = unitSetLines?.FirstOrDefault(x => x.MAINUNIT == 1);
+                if (mainUnitLine == null) {
                     unrecords.Add($"{logoItem.CODE} kodundaki malzeme için ana birim bulunamadı. İrsaliye No: {dispatch.IRSALIYE_NO}");
                     continue;
                 }
@@ -265,24 +264,23 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 // A null, 0 or -1 id, or no card, leaves the slip without one, and SHIPINFOREF
                 // becomes 0.
                 if (shipInfo == null && clCard != null && dispatch.SANTIYE_ID > 0) {
-                    var db2 = new Data.SunsetDatabase();
-                    var defineWork = db2.Santiye.FindById(dispatch.SANTIYE_ID.Value);
-                    if (defineWork != null) {
+                    var santiye = new Data.SunsetDatabase().Santiye.FindById(dispatch.SANTIYE_ID.Value);
+                    if (santiye != null) {
                         // The site name is cut to fit the fields: 50 characters for name and
                         // title, 200 for the first address line; the postal code takes at most
                         // the first 5 characters of the fax.
                         shipInfo = new LG_FFF_SHIPINFO() {
                             CLIENTREF = clCard.LOGICALREF,
                             CODE = dispatch.SANTIYE_ID.Value.ToString(),
-                            NAME = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 50))) ?? string.Empty,
-                            ADDR1 = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 200))) ?? string.Empty,
-                            TITLE = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 50))) ?? string.Empty,
+                            NAME = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 50))) ?? string.Empty,
+                            ADDR1 = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 200))) ?? string.Empty,
+                            TITLE = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 50))) ?? string.Empty,
                             COUNTRYCODE = "TR",
                             COUNTRY = "TÜRKİYE",
                             SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32(),
-                            POSTCODE = defineWork.FAX?.Substring(0, Math.Min(defineWork.FAX.Length, 5)) ?? string.Empty,
-                            CITY = defineWork.KENT,
-                            TOWN = defineWork.ILCE,
+                            POSTCODE = santiye.FAX?.Substring(0, Math.Min(santiye.FAX.Length, 5)) ?? string.Empty,
+                            CITY = santiye.KENT,
+                            TOWN = santiye.ILCE,
                         };
                         // The new address is inserted into Logo during preparation, before the
                         // user confirms. It therefore remains even if the user later declines
@@ -333,8 +331,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 var driverNameParts = (dispatch.KAMYON_SOFOR ?? string.Empty).Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries);
                 var driverName = string.Join(" ", driverNameParts.Take(Math.Max(driverNameParts.Length - 1, 1))); // ad
                 var driverSurname = driverNameParts.Length > 1 ? driverNameParts.Last() : string.Empty; // soyad
-                var db3 = new Data.SunsetDatabase();
-                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
+                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? new Data.SunsetDatabase().Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
                 fiche.EINVOICEDET = new LG_FFF_PP_EINVOICEDET() {
                     DRIVERNAME1 = driverName,
                     DRIVERSURNAME1 = driverSurname,
@@ -353,8 +350,8 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                     STFICHELNNO = 1,
                     CLIENTREF = fiche.CLIENTREF,
                     AMOUNT = (double)(dispatch.NET_MIKTAR ?? 0),
-                    UOMREF = basketUnitLine.LOGICALREF,
-                    USREF = basketUnitLine.UNITSETREF,
+                    UOMREF = mainUnitLine.LOGICALREF,
+                    USREF = mainUnitLine.UNITSETREF,
                     UINFO1 = 1,
                     UINFO2 = 1,
                     VAT = logoItem.VAT, // Bu bilgi Logo'da eşleşen stok karttan alınıyor
@@ -401,15 +398,15 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             // exception stops the loop, earlier notes stay posted and stamped, while later ones
             // remain unposted and can be retried.
             foreach (var fiche in fiches) {
-                var stfiche = models[fiche];
-                Program.Logger.Log($"{fiche.FICHENO} numaralı irsaliye Logo'ya işleniyor. İrsaliye No: {stfiche.IRSALIYE_NO}");
+                var dispatch = models[fiche];
+                Program.Logger.Log($"{fiche.FICHENO} numaralı irsaliye Logo'ya işleniyor. İrsaliye No: {dispatch.IRSALIYE_NO}");
                 // The template reference is passed along with the slip so posting is tied to the
                 // same number template that was checked above.
                 Program.PeriodServiceContext.Dispatch.Ekle(fiche, ldocNumberRef);
-                Program.Logger.Log($"[{fiche.LOGICALREF}] {fiche.FICHENO} numaralı irsaliye Logo'ya işlendi. İrsaliye No: {stfiche.IRSALIYE_NO}");
+                Program.Logger.Log($"[{fiche.LOGICALREF}] {fiche.FICHENO} numaralı irsaliye Logo'ya işlendi. İrsaliye No: {dispatch.IRSALIYE_NO}");
                 // record irsaliye yaz
-                stfiche.STFICHEREF1 = fiche.LOGICALREF;
-                db.Irsaliye.UpdateSTFICHEREF1(stfiche.ID, fiche.LOGICALREF);
+                dispatch.STFICHEREF1 = fiche.LOGICALREF;
+                db.Irsaliye.UpdateSTFICHEREF1(dispatch.ID, fiche.LOGICALREF);
             }
             Program.Logger.Log($"{fiches.Count} adet irsaliye Logo'ya işlendi.");
             FormExtensions.ShowInfo(this, $"{fiches.Count} adet irsaliye Logo'ya işlendi", "Bilgi");
@@ -601,9 +598,9 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             xml.Document.Elements().FirstOrDefault()?.Add(squareCodeXml); //xsltde bulamadığı için main document un altına ekliyoruz
             // The declaration is written separately because XDocument.ToString leaves it out.
             File.WriteAllText(xmlPath, xml.Declaration.ToString() + Environment.NewLine + xml.ToString(), Encoding.UTF8);
-            var fTest = new FormViewXslt();
-            fTest.LoadHtml(xsltPath, xmlPath);
-            fTest.ShowDialog();
+            var frm = new FormViewXslt();
+            frm.LoadHtml(xsltPath, xmlPath);
+            frm.ShowDialog();
         }
 
         /// <summary>
@@ -704,8 +701,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 switch (malzemeEslestirmeAlaniSunset) {
                     case Modules.Sunset.Data.SunsetMalzemeEslestirmeAlaniSunset.ReceteNo: {
                             if (dispatch.RECETE_ID != null && dispatch.RECETE_ID > 0) {
-                                var db1 = new Data.SunsetDatabase();
-                                malzemeKodu = db1.Recete.ReferansIleBul(dispatch.RECETE_ID.Value)?.RECETE_NO;
+                                malzemeKodu = new Data.SunsetDatabase().Recete.ReferansIleBul(dispatch.RECETE_ID.Value)?.RECETE_NO;
                             }
                             else {
                                 FormExtensions.ShowError(this, $"Reçete bulunamadı. İrsaliye No: {dispatch.IRSALIYE_NO}. Reçete Id: {dispatch.RECETE_ID}", "Hata");
@@ -746,9 +742,9 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                     unrecords.Add($"{dispatch.BETON_KODU} kodunda bir malzeme bulunamadı. İrsaliye No: {dispatch.IRSALIYE_NO}");
                     continue;
                 }
-                var basketUnitLines = Program.FirmContext.UNITSETL.BirimSetiReferansiIleBul(logoItem.UNITSETREF);
-                var basketUnitLine = basketUnitLines?.FirstOrDefault(x => x.MAINUNIT == 1);
-                if (basketUnitLine == null) {
+                var unitSetLines = Program.FirmContext.UNITSETL.BirimSetiReferansiIleBul(logoItem.UNITSETREF);
+                var mainUnitLine = unitSetLines?.FirstOrDefault(x => x.MAINUNIT == 1);
+                if (mainUnitLine == null) {
                     unrecords.Add($"{logoItem.CODE} kodundaki malzeme için ana birim bulunamadı. İrsaliye No: {dispatch.IRSALIYE_NO}");
                     continue;
                 }
@@ -757,21 +753,20 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 var shipinfoList = clCard != null ? Program.FirmContext.SHIPINFO.CariKartReferansiIleBul(clCard.LOGICALREF) : new List<LG_FFF_SHIPINFO>();
                 var shipInfo = shipinfoList.FirstOrDefault(x => dispatch.SANTIYE_ID.HasValue && x.CODE == dispatch.SANTIYE_ID.Value.ToString());
                 if (shipInfo == null && clCard != null && dispatch.SANTIYE_ID > 0) {
-                    var db2 = new Data.SunsetDatabase();
-                    var defineWork = db2.Santiye.FindById(dispatch.SANTIYE_ID.Value);
-                    if (defineWork != null) {
+                    var santiye = new Data.SunsetDatabase().Santiye.FindById(dispatch.SANTIYE_ID.Value);
+                    if (santiye != null) {
                         shipInfo = new LG_FFF_SHIPINFO() {
                             CLIENTREF = clCard.LOGICALREF,
                             CODE = dispatch.SANTIYE_ID.Value.ToString(),
-                            NAME = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 50))) ?? string.Empty,
-                            ADDR1 = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 200))) ?? string.Empty,
-                            TITLE = (defineWork.ADI?.Substring(0, Math.Min(defineWork.ADI.Length, 50))) ?? string.Empty,
+                            NAME = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 50))) ?? string.Empty,
+                            ADDR1 = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 200))) ?? string.Empty,
+                            TITLE = (santiye.ADI?.Substring(0, Math.Min(santiye.ADI.Length, 50))) ?? string.Empty,
                             COUNTRYCODE = "TR",
                             COUNTRY = "TÜRKİYE",
                             SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32(),
-                            POSTCODE = defineWork.FAX?.Substring(0, Math.Min(defineWork.FAX.Length, 5)) ?? string.Empty,
-                            CITY = defineWork.KENT,
-                            TOWN = defineWork.ILCE,
+                            POSTCODE = santiye.FAX?.Substring(0, Math.Min(santiye.FAX.Length, 5)) ?? string.Empty,
+                            CITY = santiye.KENT,
+                            TOWN = santiye.ILCE,
                         };
                         Program.FirmContext.SHIPINFO.Ekle(shipInfo);
                     }
@@ -814,8 +809,7 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                 var driverNameParts = (dispatch.KAMYON_SOFOR ?? string.Empty).Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries);
                 var driverName = string.Join(" ", driverNameParts.Take(Math.Max(driverNameParts.Length - 1, 1))); // ad
                 var driverSurname = driverNameParts.Length > 1 ? driverNameParts.Last() : string.Empty; // soyad
-                var db3 = new Data.SunsetDatabase();
-                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? db3.Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
+                var soforBilgisi = dispatch.SOFOR_ID.HasValue ? new Data.SunsetDatabase().Soferler.SoforBilgiGetir(dispatch.SOFOR_ID.Value) : null;
                 fiche.EINVOICEDET = new LG_FFF_PP_EINVOICEDET() {
                     DRIVERNAME1 = driverName,
                     DRIVERSURNAME1 = driverSurname,
@@ -832,8 +826,8 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
                     STFICHELNNO = 1,
                     CLIENTREF = fiche.CLIENTREF,
                     AMOUNT = (double)(dispatch.NET_MIKTAR ?? 0),
-                    UOMREF = basketUnitLine.LOGICALREF,
-                    USREF = basketUnitLine.UNITSETREF,
+                    UOMREF = mainUnitLine.LOGICALREF,
+                    USREF = mainUnitLine.UNITSETREF,
                     UINFO1 = 1,
                     UINFO2 = 1,
                     VAT = logoItem.VAT, // Bu bilgi Logo'da eşleşen stok karttan alınıyor
@@ -872,13 +866,13 @@ namespace E_DONUSUM.Modules.Sunset.Forms {
             var db = new Data.SunsetDatabase();
             Program.Logger.Log($"{fiches.Count} adet irsaliye Logo'ya işleniyor.");
             foreach (var fiche in fiches) {
-                var stfiche = models[fiche];
-                Program.Logger.Log($"{fiche.FICHENO} numaralı irsaliye Logo'ya işleniyor. İrsaliye No: {stfiche.IRSALIYE_NO}");
+                var dispatch = models[fiche];
+                Program.Logger.Log($"{fiche.FICHENO} numaralı irsaliye Logo'ya işleniyor. İrsaliye No: {dispatch.IRSALIYE_NO}");
                 Program.PeriodServiceContext.Dispatch.Ekle(fiche, ldocNumberRef);
-                Program.Logger.Log($"[{fiche.LOGICALREF}] {fiche.FICHENO} numaralı irsaliye Logo'ya işlendi. İrsaliye No: {stfiche.IRSALIYE_NO}");
+                Program.Logger.Log($"[{fiche.LOGICALREF}] {fiche.FICHENO} numaralı irsaliye Logo'ya işlendi. İrsaliye No: {dispatch.IRSALIYE_NO}");
                 // record irsaliye yaz
-                stfiche.STFICHEREF2 = fiche.LOGICALREF;
-                db.Irsaliye.UpdateSTFICHEREF2(stfiche.ID, fiche.LOGICALREF);
+                dispatch.STFICHEREF2 = fiche.LOGICALREF;
+                db.Irsaliye.UpdateSTFICHEREF2(dispatch.ID, fiche.LOGICALREF);
             }
             Program.Logger.Log($"{fiches.Count} adet irsaliye Logo'ya işlendi.");
             FormExtensions.ShowInfo(this, $"{fiches.Count} adet irsaliye Logo'ya işlendi", "Bilgi");
