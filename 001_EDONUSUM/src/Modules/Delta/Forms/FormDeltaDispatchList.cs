@@ -442,9 +442,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
 
                 // The code text is built from the reserved FICHENO and the same `now` value. It is
                 // stored in the document details, and printing rebuilds it from the saved slip.
-                var sevkNo = DispatchSquareCodeCreator.Create(dispatch, now, fiche.FICHENO, deltaVergiNo);
+                var squareCode = DispatchSquareCodeCreator.Create(dispatch, now, fiche.FICHENO, deltaVergiNo);
 
-                fiche.DetayliBilgi.SetDataAsString(sevkNo);
+                fiche.DetayliBilgi.SetDataAsString(squareCode);
 
                 fiches.Add(fiche);
                 ficheDispatchs.Add(fiche, dispatch);
@@ -468,9 +468,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     return;
                 }
 
-                var result = this.AskQuestion($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenebilir?{Environment.NewLine}Devam etmek istiyor musunuz?", "Dikkat");
-
-                if (result == false)
+                if (!this.AskQuestion($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenebilir?{Environment.NewLine}Devam etmek istiyor musunuz?", "Dikkat"))
                     return;
 
                 Program.Logger.Log($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenmesi için devam ediliyor.");
@@ -659,9 +657,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
             // Date plus FTIME rebuilds the posting time, so the square code text matches the one
             // stored at posting, to the precision of Logo's time integer.
             var ficheTime = fiche.DATE_.Date.Add(fiche.FTIME.ToLogoTime());
-            var sevkNo = DispatchSquareCodeCreator.Create(dispatch, ficheTime, fiche.FICHENO, DeltaParameters.FirmaVergiNo);
+            var squareCode = DispatchSquareCodeCreator.Create(dispatch, ficheTime, fiche.FICHENO, DeltaParameters.FirmaVergiNo);
             var guidQRCode = QRCodeBase64Converter.Convert(fiche.GUID);
-            var ettnQRCode = QRCodeBase64Converter.Convert(sevkNo);
+            var betonQRCode = QRCodeBase64Converter.Convert(squareCode);
 
             var xml = fiche.ToEXml(Program.CAPIFIRM, new[]{
                         new AdditionalDocumentReference()
@@ -675,7 +673,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                         },
                         new AdditionalDocumentReference()
                         {
-                            DataBase64 = ettnQRCode,
+                            DataBase64 = betonQRCode,
                             DocumentType = "BARCODE",
                             FileName = "beton_barcode.png",
                             Id = "BETON_BARCODE",
@@ -1046,9 +1044,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     DOCNR = 1
                 };
 
-                var sevkNo = DispatchSquareCodeCreator.Create(dispatch, now, fiche.FICHENO, deltaVergiNo);
+                var squareCode = DispatchSquareCodeCreator.Create(dispatch, now, fiche.FICHENO, deltaVergiNo);
 
-                fiche.DetayliBilgi.SetDataAsString(sevkNo);
+                fiche.DetayliBilgi.SetDataAsString(squareCode);
 
                 fiches.Add(fiche);
                 ficheDispatchs.Add(fiche, dispatch);
@@ -1067,9 +1065,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                     return;
                 }
 
-                var result = this.AskQuestion($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenebilir?{Environment.NewLine}Devam etmek istiyor musunuz?", "Dikkat");
-
-                if (result == false)
+                if (!this.AskQuestion($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenebilir?{Environment.NewLine}Devam etmek istiyor musunuz?", "Dikkat"))
                     return;
 
                 Program.Logger.Log($"{fiches.Count}/{selectedRows.Length} adet irsaliye Logo'ya işlenmesi için devam ediliyor.");
@@ -1157,8 +1153,8 @@ namespace E_DONUSUM.Modules.Delta.Forms
             Program.CAPIFIRM = tmpCapifirm.First(x => x.NR == E_DONUSUM.Data.LogoDbSettings.FirmNumber);
             Program.CAPIPERIOD = tmpCapiperiod.First(x => x.FIRMNR == E_DONUSUM.Data.LogoDbSettings.FirmNumber && x.NR == E_DONUSUM.Data.LogoDbSettings.PeriodNumber);
 
-            Program.FirmContext = Program.LogoContext.GetFirmContext((int)Program.CAPIFIRM.NR);
-            Program.PeriodContext = Program.FirmContext.GetPeriodContext((int)Program.CAPIPERIOD.NR);
+            Program.FirmContext = Program.LogoContext.GetFirmContext(Program.CAPIFIRM.NR);
+            Program.PeriodContext = Program.FirmContext.GetPeriodContext(Program.CAPIPERIOD.NR);
 
             Program.FirmServiceContext = new FirmServiceContext(Program.FirmContext);
             Program.PeriodServiceContext = new PeriodServiceContext(Program.PeriodContext);

@@ -21,9 +21,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.cbLogoNoButonunuGizle = new DevExpress.XtraEditors.CheckEdit();
             this.cbParametrelerButonunuGizle = new DevExpress.XtraEditors.CheckEdit();
             this.cbVeritabaniButonunuGizle = new DevExpress.XtraEditors.CheckEdit();
-            this.cbMalzemeEslestirmeSunset = new DevExpress.XtraEditors.ImageComboBoxEdit();
+            this.cbMalzemeEslestirmeDelta = new DevExpress.XtraEditors.ImageComboBoxEdit();
             this.cbMalzemeEslestirmeLogo = new DevExpress.XtraEditors.ImageComboBoxEdit();
-            this.cbCariEslestirmeSunset = new DevExpress.XtraEditors.ImageComboBoxEdit();
+            this.cbCariEslestirmeDelta = new DevExpress.XtraEditors.ImageComboBoxEdit();
             this.cbCariEslestirmeLogo = new DevExpress.XtraEditors.ImageComboBoxEdit();
             this.labelControl6 = new DevExpress.XtraEditors.LabelControl();
             this.labelControl4 = new DevExpress.XtraEditors.LabelControl();
@@ -53,9 +53,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
             ((System.ComponentModel.ISupportInitialize)(this.cbLogoNoButonunuGizle.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbParametrelerButonunuGizle.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbVeritabaniButonunuGizle.Properties)).BeginInit();
-            ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeSunset.Properties)).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeDelta.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeLogo.Properties)).BeginInit();
-            ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeSunset.Properties)).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeDelta.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeLogo.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbFirm.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbPeriod.Properties)).BeginInit();
@@ -110,14 +110,14 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.cbVeritabaniButonunuGizle.Size = new System.Drawing.Size(224, 19);
             this.cbVeritabaniButonunuGizle.TabIndex = 29;
             // 
-            // cbMalzemeEslestirmeSunset
+            // cbMalzemeEslestirmeDelta
             // 
-            this.cbMalzemeEslestirmeSunset.Location = new System.Drawing.Point(200, 69);
-            this.cbMalzemeEslestirmeSunset.Name = "cbMalzemeEslestirmeSunset";
-            this.cbMalzemeEslestirmeSunset.Properties.Buttons.AddRange(new DevExpress.XtraEditors.Controls.EditorButton[] {
+            this.cbMalzemeEslestirmeDelta.Location = new System.Drawing.Point(200, 69);
+            this.cbMalzemeEslestirmeDelta.Name = "cbMalzemeEslestirmeDelta";
+            this.cbMalzemeEslestirmeDelta.Properties.Buttons.AddRange(new DevExpress.XtraEditors.Controls.EditorButton[] {
             new DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)});
-            this.cbMalzemeEslestirmeSunset.Size = new System.Drawing.Size(162, 20);
-            this.cbMalzemeEslestirmeSunset.TabIndex = 22;
+            this.cbMalzemeEslestirmeDelta.Size = new System.Drawing.Size(162, 20);
+            this.cbMalzemeEslestirmeDelta.TabIndex = 22;
             // 
             // cbMalzemeEslestirmeLogo
             // 
@@ -128,14 +128,14 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.cbMalzemeEslestirmeLogo.Size = new System.Drawing.Size(162, 20);
             this.cbMalzemeEslestirmeLogo.TabIndex = 24;
             // 
-            // cbCariEslestirmeSunset
+            // cbCariEslestirmeDelta
             // 
-            this.cbCariEslestirmeSunset.Location = new System.Drawing.Point(200, 17);
-            this.cbCariEslestirmeSunset.Name = "cbCariEslestirmeSunset";
-            this.cbCariEslestirmeSunset.Properties.Buttons.AddRange(new DevExpress.XtraEditors.Controls.EditorButton[] {
+            this.cbCariEslestirmeDelta.Location = new System.Drawing.Point(200, 17);
+            this.cbCariEslestirmeDelta.Name = "cbCariEslestirmeDelta";
+            this.cbCariEslestirmeDelta.Properties.Buttons.AddRange(new DevExpress.XtraEditors.Controls.EditorButton[] {
             new DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)});
-            this.cbCariEslestirmeSunset.Size = new System.Drawing.Size(162, 20);
-            this.cbCariEslestirmeSunset.TabIndex = 18;
+            this.cbCariEslestirmeDelta.Size = new System.Drawing.Size(162, 20);
+            this.cbCariEslestirmeDelta.TabIndex = 18;
             // 
             // cbCariEslestirmeLogo
             // 
@@ -370,9 +370,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.Controls.Add(this.cbVeritabaniButonunuGizle);
             this.Controls.Add(this.btnCancel);
             this.Controls.Add(this.btnOk);
-            this.Controls.Add(this.cbMalzemeEslestirmeSunset);
+            this.Controls.Add(this.cbMalzemeEslestirmeDelta);
             this.Controls.Add(this.cbMalzemeEslestirmeLogo);
-            this.Controls.Add(this.cbCariEslestirmeSunset);
+            this.Controls.Add(this.cbCariEslestirmeDelta);
             this.Controls.Add(this.cbCariEslestirmeLogo);
             this.Controls.Add(this.labelControl6);
             this.Controls.Add(this.labelControl4);
@@ -384,15 +384,15 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.Name = "FormDeltaParameters";
             this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
             this.Text = "Parametreler";
-            this.Load += new System.EventHandler(this.Form1_Load);
+            this.Load += new System.EventHandler(this.FormDeltaParameters_Load);
             ((System.ComponentModel.ISupportInitialize)(this.teFirmaVergiNo.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.teTasiyiciKodu.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbLogoNoButonunuGizle.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbParametrelerButonunuGizle.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbVeritabaniButonunuGizle.Properties)).EndInit();
-            ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeSunset.Properties)).EndInit();
+            ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeDelta.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbMalzemeEslestirmeLogo.Properties)).EndInit();
-            ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeSunset.Properties)).EndInit();
+            ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeDelta.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbCariEslestirmeLogo.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbFirm.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.cbPeriod.Properties)).EndInit();
@@ -419,9 +419,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
         private DevExpress.XtraEditors.CheckEdit cbVeritabaniButonunuGizle;
         private DevExpress.XtraEditors.SimpleButton btnCancel;
         private DevExpress.XtraEditors.SimpleButton btnOk;
-        private DevExpress.XtraEditors.ImageComboBoxEdit cbMalzemeEslestirmeSunset;
+        private DevExpress.XtraEditors.ImageComboBoxEdit cbMalzemeEslestirmeDelta;
         private DevExpress.XtraEditors.ImageComboBoxEdit cbMalzemeEslestirmeLogo;
-        private DevExpress.XtraEditors.ImageComboBoxEdit cbCariEslestirmeSunset;
+        private DevExpress.XtraEditors.ImageComboBoxEdit cbCariEslestirmeDelta;
         private DevExpress.XtraEditors.ImageComboBoxEdit cbCariEslestirmeLogo;
         private DevExpress.XtraEditors.LabelControl labelControl6;
         private DevExpress.XtraEditors.LabelControl labelControl4;

@@ -40,16 +40,16 @@ namespace E_DONUSUM.Modules.Delta.Forms
             _firmNo = DeltaParameters.FirmNumber;
             _periodNo = DeltaParameters.PeriodNumber;
 
-            cbCariEslestirmeSunset.Properties.AddEnum<DeltaCariHesapEslestirmeAlaniDelta>();
+            cbCariEslestirmeDelta.Properties.AddEnum<DeltaCariHesapEslestirmeAlaniDelta>();
             cbCariEslestirmeLogo.Properties.AddEnum<DeltaCariHesapEslestirmeAlaniLogo>();
-            cbMalzemeEslestirmeSunset.Properties.AddEnum<DeltaMalzemeEslestirmeAlaniDelta>();
+            cbMalzemeEslestirmeDelta.Properties.AddEnum<DeltaMalzemeEslestirmeAlaniDelta>();
             cbMalzemeEslestirmeLogo.Properties.AddEnum<DeltaMalzemeEslestirmeAlaniLogo>();
 
             // Casting the enum to an index assumes the items added above follow the enum's order
             // starting at 0.
-            cbCariEslestirmeSunset.SelectedIndex = (int)DeltaParameters.CariHesapEslestirmeAlaniDelta;
+            cbCariEslestirmeDelta.SelectedIndex = (int)DeltaParameters.CariHesapEslestirmeAlaniDelta;
             cbCariEslestirmeLogo.SelectedIndex = (int)DeltaParameters.CariHesapEslestirmeAlaniLogo;
-            cbMalzemeEslestirmeSunset.SelectedIndex = (int)DeltaParameters.MalzemeEslestirmeAlaniDelta;
+            cbMalzemeEslestirmeDelta.SelectedIndex = (int)DeltaParameters.MalzemeEslestirmeAlaniDelta;
             cbMalzemeEslestirmeLogo.SelectedIndex = (int)DeltaParameters.MalzemeEslestirmeAlaniLogo;
 
             teTasiyiciKodu.Text = DeltaParameters.TasiyiciKodu;
@@ -73,9 +73,9 @@ namespace E_DONUSUM.Modules.Delta.Forms
 
         private void btnOk_Click(object sender, EventArgs e)
         {
-            DeltaParameters.CariHesapEslestirmeAlaniDelta = (DeltaCariHesapEslestirmeAlaniDelta)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbCariEslestirmeSunset.SelectedItem).Value;
+            DeltaParameters.CariHesapEslestirmeAlaniDelta = (DeltaCariHesapEslestirmeAlaniDelta)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbCariEslestirmeDelta.SelectedItem).Value;
             DeltaParameters.CariHesapEslestirmeAlaniLogo = (DeltaCariHesapEslestirmeAlaniLogo)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbCariEslestirmeLogo.SelectedItem).Value;
-            DeltaParameters.MalzemeEslestirmeAlaniDelta = (DeltaMalzemeEslestirmeAlaniDelta)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbMalzemeEslestirmeSunset.SelectedItem).Value;
+            DeltaParameters.MalzemeEslestirmeAlaniDelta = (DeltaMalzemeEslestirmeAlaniDelta)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbMalzemeEslestirmeDelta.SelectedItem).Value;
             DeltaParameters.MalzemeEslestirmeAlaniLogo = (DeltaMalzemeEslestirmeAlaniLogo)((DevExpress.XtraEditors.Controls.ImageComboBoxItem)cbMalzemeEslestirmeLogo.SelectedItem).Value;
 
             DeltaParameters.TasiyiciKodu = teTasiyiciKodu.Text;
@@ -139,7 +139,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             Program.PeriodServiceContext = new PeriodServiceContext(Program.PeriodContext);
         }
 
-        private void Form1_Load(object sender, EventArgs e)
+        private void FormDeltaParameters_Load(object sender, EventArgs e)
         {
             
         }
