@@ -204,7 +204,7 @@ namespace E_DONUSUM.Tests
             {
                 entered.Add(Ui.Field<TextEdit>(f, "teKodu").Text + "|" + Ui.Field<TextEdit>(f, "teUnvan").Text);
                 Ui.Field<TextEdit>(f, "teAdres").Text = "Yeni Adres " + p;
-                Ui.Field<TextEdit>(f, "tellce").Text = "MERKEZ";
+                Ui.Field<TextEdit>(f, "teIlce").Text = "MERKEZ";
                 Ui.Field<SimpleButton>(f, "btnOk").PerformClick();
             };
 

@@ -29,7 +29,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.teAciklamsi = new DevExpress.XtraEditors.TextEdit();
             this.teUnvan = new DevExpress.XtraEditors.TextEdit();
             this.teAdres = new DevExpress.XtraEditors.TextEdit();
-            this.tellce = new DevExpress.XtraEditors.TextEdit();
+            this.teIlce = new DevExpress.XtraEditors.TextEdit();
             this.tePostKodu = new DevExpress.XtraEditors.TextEdit();
             this.btnCancel = new DevExpress.XtraEditors.SimpleButton();
             this.btnOk = new DevExpress.XtraEditors.SimpleButton();
@@ -37,7 +37,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             ((System.ComponentModel.ISupportInitialize)(this.teAciklamsi.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.teUnvan.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.teAdres.Properties)).BeginInit();
-            ((System.ComponentModel.ISupportInitialize)(this.tellce.Properties)).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)(this.teIlce.Properties)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.tePostKodu.Properties)).BeginInit();
             this.SuspendLayout();
             // 
@@ -130,12 +130,12 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.teAdres.Size = new System.Drawing.Size(261, 20);
             this.teAdres.TabIndex = 10;
             // 
-            // tellce
+            // teIlce
             // 
-            this.tellce.Location = new System.Drawing.Point(93, 227);
-            this.tellce.Name = "tellce";
-            this.tellce.Size = new System.Drawing.Size(113, 20);
-            this.tellce.TabIndex = 11;
+            this.teIlce.Location = new System.Drawing.Point(93, 227);
+            this.teIlce.Name = "teIlce";
+            this.teIlce.Size = new System.Drawing.Size(113, 20);
+            this.teIlce.TabIndex = 11;
             // 
             // tePostKodu
             // 
@@ -175,7 +175,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             this.Controls.Add(this.btnCancel);
             this.Controls.Add(this.btnOk);
             this.Controls.Add(this.tePostKodu);
-            this.Controls.Add(this.tellce);
+            this.Controls.Add(this.teIlce);
             this.Controls.Add(this.teAdres);
             this.Controls.Add(this.teUnvan);
             this.Controls.Add(this.teAciklamsi);
@@ -193,7 +193,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
             ((System.ComponentModel.ISupportInitialize)(this.teAciklamsi.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.teUnvan.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.teAdres.Properties)).EndInit();
-            ((System.ComponentModel.ISupportInitialize)(this.tellce.Properties)).EndInit();
+            ((System.ComponentModel.ISupportInitialize)(this.teIlce.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.tePostKodu.Properties)).EndInit();
             this.ResumeLayout(false);
             this.PerformLayout();
@@ -215,7 +215,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
         public DevExpress.XtraEditors.TextEdit teAciklamsi;
         public DevExpress.XtraEditors.TextEdit teUnvan;
         public DevExpress.XtraEditors.TextEdit teAdres;
-        public DevExpress.XtraEditors.TextEdit tellce;
+        public DevExpress.XtraEditors.TextEdit teIlce;
         public DevExpress.XtraEditors.TextEdit tePostKodu;
     }
 }

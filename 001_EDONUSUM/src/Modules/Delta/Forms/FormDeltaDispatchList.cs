@@ -336,7 +336,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                             shipInfo.COUNTRYCODE = "TR";
                             shipInfo.COUNTRY = "TÜRKİYE";
                             shipInfo.CITY = "KASTAMONU";
-                            shipInfo.TOWN = frmAdres.tellce.Text;
+                            shipInfo.TOWN = frmAdres.teIlce.Text;
                             shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
                             shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
 
@@ -952,7 +952,7 @@ namespace E_DONUSUM.Modules.Delta.Forms
                             shipInfo.COUNTRYCODE = "TR";
                             shipInfo.COUNTRY = "TÜRKİYE";
                             shipInfo.CITY = "KASTAMONU";
-                            shipInfo.TOWN = frmAdres.tellce.Text;
+                            shipInfo.TOWN = frmAdres.teIlce.Text;
                             shipInfo.POSTCODE = frmAdres.tePostKodu.Text;
                             shipInfo.SHIPENDTIME1 = new TimeSpan(23, 59, 59).ToLogoInt32();
 
